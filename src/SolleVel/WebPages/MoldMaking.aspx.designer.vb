@@ -1,0 +1,8 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace SolleVel.WebPages
+Partial Public Class MoldMaking
+End Class
+End Namespace

@@ -1,0 +1,9 @@
+Namespace SolleVel.WebPages
+''' <summary>
+''' Adds nothing beyond BaseClasses.WebPage; no load-time code runs in this class.
+''' </summary>
+Public Class ProSealIndex
+    Inherits BaseClasses.WebPage
+
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace SolleVel.WebPages
+Partial Public Class TechIndex
+    Inherits BaseClasses.WebPage
+
+End Class
+End Namespace

@@ -1,0 +1,11 @@
+''' <summary>
+''' Nothing runs at load, so every request renders the same markup.
+''' </summary>
+Public Class _default
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+    End Sub
+
+End Class
