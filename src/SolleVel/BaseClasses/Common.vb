@@ -728,6 +728,11 @@ Namespace SolleVel.BaseClasses
             End Try
         End Function
 
+        Public Enum CheckoutSteps
+            BillingShippingInfo = 1
+            Shipping = 2
+        End Enum
+
         Public Class UPSShipMethods
             Public Const UPSNextDay As String = "13"
             Public Const UPS2Day As String = "02"

@@ -487,7 +487,7 @@ Namespace SolleVel.BusinessClasses
             wsMasterService = Nothing
             ' The service channel is created before the Try block, so a failure here is thrown
             ' directly to the caller.
-            Dim endpointAddress As New System.ServiceModel.EndpointAddress("http://erp-service.example:8084/MAS500Service")
+            Dim endpointAddress As New System.ServiceModel.EndpointAddress(System.Configuration.ConfigurationManager.AppSettings("MAS500ServiceURL"))
             wsMasterService = System.ServiceModel.ChannelFactory(Of MAS500wcf.IMas500Service).CreateChannel(New System.ServiceModel.BasicHttpBinding, endpointAddress)
 
             Dim dsPriceInfo As DataSet

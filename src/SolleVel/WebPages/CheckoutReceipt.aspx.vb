@@ -51,7 +51,7 @@ Partial Public Class CheckoutReceipt
     Private Sub PopulateOrderTotals(ByVal orderID As Integer)
         Try
             Dim objMoney As System.Globalization.NumberFormatInfo
-            Dim objCartDetail As ShoppingCart.CartDetails
+            Dim objCartDetail As BusinessClasses.ShoppingCart.CartDetails
             Dim objOrders As Orders
             Dim TrackType As String
 

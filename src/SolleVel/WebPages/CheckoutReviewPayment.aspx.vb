@@ -66,7 +66,7 @@ Public Class CheckoutReviewPayment
                 Call PopulateShoppingCartList()
             End If
 
-            If AdminMode = True Then
+            If WebHelpers.AdminMode = True Then
                 ddlSalesPerson.Visible = False
             Else
                 'Used for future functionality where reps will buy on the site
@@ -79,17 +79,17 @@ Public Class CheckoutReviewPayment
 
     Private Sub PopulateShoppingCartTotals()
         Try
-            Dim MyShoppingCart As New ShoppingCart
-            Dim MyCartDetails As ShoppingCart.CartDetails
+            Dim MyShoppingCart As New BusinessClasses.ShoppingCart
+            Dim MyCartDetails As BusinessClasses.ShoppingCart.CartDetails
             Dim MyPersonalInfo As New Customers
             Dim MyPersonalInfoDetails As Customers.CustomerDetails
             Dim MyCartID As Integer
             Dim MyNumberFormat As New System.Globalization.NumberFormatInfo
             MyNumberFormat.CurrencyNegativePattern = 1
             MyNumberFormat.CurrencySymbol = "$"
-            MyCartID = ReturnCartIdFromCookie(True)
+            MyCartID = WebHelpers.ReturnCartIdFromCookie(True)
             CheckoutCode.Text = MyCartID.ToString
-            Call VerifyCheckoutStep(MyCartID, 3)
+            Call WebHelpers.VerifyCheckoutStep(MyCartID, 3)
             MyPersonalInfoDetails = MyPersonalInfo.ReturnCustomerDetails(WebHelpers.ValueUserIdentity())
             'Calculate the current cart totals
             Call MyShoppingCart.UpdateCartTotals(MyCartID)
@@ -159,10 +159,10 @@ Public Class CheckoutReviewPayment
 
     Private Sub MyList_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridItemEventArgs) Handles MyList.ItemDataBound
         Select Case e.Item.ItemType
-            Case Header, Footer
+            Case ListItemType.Header, ListItemType.Footer
             Case ListItemType.Item, ListItemType.AlternatingItem
-                Dim ExtendedAmount As Double = Convert.ToDouble(SafeCastDecimal(CType(e.Item.FindControl("ExtendedAmount"), Label).Text))
-                Dim ListDiscount As Double = Convert.ToDouble(SafeCastDecimal(e.Item.Cells(5).Text))
+                Dim ExtendedAmount As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal(CType(e.Item.FindControl("ExtendedAmount"), Label).Text))
+                Dim ListDiscount As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal(e.Item.Cells(5).Text))
                 If ExtendedAmount < 0 Then
                     e.Item.Cells(1).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
                     e.Item.Cells(2).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
@@ -179,7 +179,7 @@ Public Class CheckoutReviewPayment
 
     Private Sub PopulateShoppingCartList()
         Try
-            Dim MyShoppingCart As New ShoppingCart
+            Dim MyShoppingCart As New BusinessClasses.ShoppingCart
             Dim MyCartID As Integer
             MyCartID = CInt(CheckoutCode.Text)
             If MyShoppingCart.ReturnCartItemCount(MyCartID) = 0 Then
@@ -200,9 +200,9 @@ Public Class CheckoutReviewPayment
             MyNumberFormat.CurrencySymbol = "$"
 
             Dim objOrders As New Orders
-            Dim objCart As New ShoppingCart
+            Dim objCart As New BusinessClasses.ShoppingCart
             Dim MyCartID As Integer
-            Dim MyCartDetails As ShoppingCart.CartDetails
+            Dim MyCartDetails As BusinessClasses.ShoppingCart.CartDetails
             Dim MyCustomerID As Integer
             Dim MyCrypto As New Cryptography
             Dim CreditCardType As Integer
@@ -217,7 +217,7 @@ Public Class CheckoutReviewPayment
             Dim UseOpenAccount As Boolean
             Dim UseCompanyCheck As Boolean
             MyCartID = CInt(CheckoutCode.Text)
-            Call VerifyCheckoutStep(MyCartID, 4)
+            Call WebHelpers.VerifyCheckoutStep(MyCartID, 4)
             MyCustomerID = WebHelpers.ValueUserIdentity()
             MyPersonalInfoDetails = MyPersonalInfo.ReturnCustomerDetails(MyCustomerID)
             'Dealer payment options apply only to approved dealers
@@ -256,7 +256,7 @@ Public Class CheckoutReviewPayment
                 Dim MyOrderID As Integer
                 Dim OrderCreationMode As String
                 Dim OrderSource As String
-                If AdminMode = True Then
+                If WebHelpers.AdminMode = True Then
                     OrderCreationMode = "P"
                 Else
                     OrderCreationMode = "I"
@@ -325,18 +325,18 @@ Public Class CheckoutReviewPayment
                         End If
                         Dim OrderNumberString As String
                         If MyCartDetails.PONumber.Length > 0 Then
-                            OrderNumberString = MyOrderID.ToString & " For PO#:" & SafeCastString(MyCartDetails.PONumber)
+                            OrderNumberString = MyOrderID.ToString & " For PO#:" & WebHelpers.SafeCastString(MyCartDetails.PONumber)
                         Else
                             OrderNumberString = MyOrderID.ToString
                         End If
                         If MyCartDetails.BillEmail = MyCartDetails.ShipEmail Then
-                            SendSMTPMail("orders@redline-parts.example", MyCartDetails.BillEmail, "", "Redline Parts Order Confirmation #:" & OrderNumberString, Body)
+                            WebHelpers.SendSMTPMail("orders@redline-parts.example", MyCartDetails.BillEmail, "", "Redline Parts Order Confirmation #:" & OrderNumberString, Body)
                         Else
-                            SendSMTPMail("orders@redline-parts.example", MyCartDetails.BillEmail, "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
-                            SendSMTPMail("orders@redline-parts.example", MyCartDetails.ShipEmail, "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
+                            WebHelpers.SendSMTPMail("orders@redline-parts.example", MyCartDetails.BillEmail, "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
+                            WebHelpers.SendSMTPMail("orders@redline-parts.example", MyCartDetails.ShipEmail, "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
                         End If
                         'Send email to sales staff about all new orders.
-                        SendSMTPMail("sales@redline-group.example", "orders@redline-parts.example", "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
+                        WebHelpers.SendSMTPMail("sales@redline-group.example", "orders@redline-parts.example", "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
                     Catch ex As Exception
 
                     End Try

@@ -109,7 +109,7 @@ Partial Public Class CheckoutBillingShipping
             ' CheckoutCode holds the cart id. On first load it was set by
             ' UpdateCartDetailsFromCustomer; on postbacks it comes from the posted form.
             WebHelpers.VerifyCheckoutStep(CInt(CheckoutCode.Text), _
-                            SolleVel.BaseClasses.WebPage.CheckoutSteps.BillingShippingInfo)
+                            SolleVel.BaseClasses.Common.CheckoutSteps.BillingShippingInfo)
 
         Catch ex As Exception
             ' Throw with no operand rethrows the exception and keeps its original stack trace.

@@ -2,7 +2,6 @@ Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
-Imports WebHelpers
 Imports ZenmeVo.SolleVel.BusinessClasses
 
 Namespace SolleVel.WebPages
@@ -33,7 +32,7 @@ Namespace SolleVel.WebPages
                     objOnlineCatalog = New OnlineCatalog()
                     ' Every key in the result is optional, so each one is checked before it is
                     ' read.
-                    hshResult = objOnlineCatalog.ReturnOnlineCatalogInfo(ValueCatalogID)
+                    hshResult = objOnlineCatalog.ReturnOnlineCatalogInfo(WebHelpers.ValueCatalogID)
 
                     If hshResult.Contains("Identifier") Then
                         ' The "|" marker characters are stripped from the displayed name.
@@ -47,7 +46,7 @@ Namespace SolleVel.WebPages
                     ' If CatalogImage is missing, ImageUrl is left as set in markup. If it is
                     ' present but empty, the placeholder image is used.
                     If hshResult.Contains("CatalogImage") Then
-                        If SafeCastString(hshResult("CatalogImage")) <> "" Then
+                        If WebHelpers.SafeCastString(hshResult("CatalogImage")) <> "" Then
                             imgGroupImage.ImageUrl = hshResult("CatalogImage").ToString
                         Else
                             'This is the placeholder for any groups which don't have the pic set up yet
@@ -100,27 +99,27 @@ Namespace SolleVel.WebPages
                     End If
 
                     If hshResult.Contains("TabTypeID") Then
-                        iTabTypeID = SafeCastInteger(hshResult("TabTypeID").ToString)
+                        iTabTypeID = WebHelpers.SafeCastInteger(hshResult("TabTypeID").ToString)
                     Else
                         iTabTypeID = 0
                     End If
 
                     If hshResult.Contains("TabIndex") Then
-                        iTabIndex = SafeCastInteger(hshResult("TabIndex").ToString)
+                        iTabIndex = WebHelpers.SafeCastInteger(hshResult("TabIndex").ToString)
                     Else
                         iTabIndex = 0
                     End If
 
                     If hshResult.Contains("BannerHTML") Then
-                        litBanner.Text = SafeCastString(hshResult("BannerHTML").ToString)
+                        litBanner.Text = WebHelpers.SafeCastString(hshResult("BannerHTML").ToString)
                     Else
                         litBanner.Text = ""
                     End If
 
                     ' The tab image is hidden when the key is missing or its value is empty.
                     If hshResult.Contains("TabImage") Then
-                        If SafeCastString(hshResult("TabImage").ToString) <> "" Then
-                            imgTabImage.ImageUrl = SafeCastString(hshResult("TabImage").ToString)
+                        If WebHelpers.SafeCastString(hshResult("TabImage").ToString) <> "" Then
+                            imgTabImage.ImageUrl = WebHelpers.SafeCastString(hshResult("TabImage").ToString)
                         Else
                             imgTabImage.Visible = False
                         End If
@@ -191,7 +190,7 @@ Namespace SolleVel.WebPages
                     End If
                     ' This must stay after lblGridTypeID is set, because ParentData_ItemDataBound
                     ' and the nested grid handlers read it during this bind.
-                    ParentData.DataSource = objOnlineCatalog.ReturnOnlineCatalogGroups(ValueCatalogID)
+                    ParentData.DataSource = objOnlineCatalog.ReturnOnlineCatalogGroups(WebHelpers.ValueCatalogID)
                     ParentData.DataBind()
 
                 Catch ex As Exception
@@ -243,7 +242,7 @@ Namespace SolleVel.WebPages
                         ' next column.
                         Try
                             If Not ctlField Is Nothing Then
-                                sValue = SafeCastString((CType(e.Item.DataItem, System.Data.DataRow))("" & col.ColumnName & ""))
+                                sValue = WebHelpers.SafeCastString((CType(e.Item.DataItem, System.Data.DataRow))("" & col.ColumnName & ""))
 
                                 If col.ColumnName = "ItemIdentifier" Or col.ColumnName = "RingSetPartNo" Or col.ColumnName = "WristPinPartNo" Or col.ColumnName = "CirclipPartNo" Or col.ColumnName = "SleevePartNo" Or col.ColumnName = "GasketPartNo" Then
                                     If sValue <> "" Then
@@ -262,17 +261,17 @@ Namespace SolleVel.WebPages
                                     End If
                                 ElseIf col.ColumnName = "BlockHeight" Then
                                     ' This always shows three decimals, so 9.8 shows as "9.800".
-                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = SafeCastDecimal(sValue).ToString("F3")
+                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = WebHelpers.SafeCastDecimal(sValue).ToString("F3")
                                 ElseIf col.ColumnName = "Stroke" And ctlField.ClientID.ToLower.Contains("repsportcompactgrid") Then
                                     ' "###.###" drops trailing zeros: 3.250 shows as "3.25" and
                                     ' 0.5 as ".5". A zero value shows as an empty cell. Columns in
                                     ' grids other than repsportcompactgrid fall through and show
                                     ' the raw value.
-                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = SafeCastDecimal(sValue).ToString("###.###")
+                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = WebHelpers.SafeCastDecimal(sValue).ToString("###.###")
                                 ElseIf col.ColumnName = "RodLength" And ctlField.ClientID.ToLower.Contains("repsportcompactgrid") Then
-                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = SafeCastDecimal(sValue).ToString("###.###")
+                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = WebHelpers.SafeCastDecimal(sValue).ToString("###.###")
                                 ElseIf col.ColumnName = "CompressionHeight" And ctlField.ClientID.ToLower.Contains("repsportcompactgrid") Then
-                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = SafeCastDecimal(sValue).ToString("###.###")
+                                    DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = WebHelpers.SafeCastDecimal(sValue).ToString("###.###")
                                 Else
                                     DirectCast(ctlField, System.Web.UI.WebControls.Literal).Text = sValue
                                 End If
@@ -309,17 +308,17 @@ Namespace SolleVel.WebPages
 
                 ' The toolbox is shown when any of the three tool texts is non-empty. Each tool
                 ' row is shown only for its own text.
-                If Not SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText1").ToString()) = "" Then
+                If Not WebHelpers.SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText1").ToString()) = "" Then
                     DirectCast(e.Item.FindControl("plcToolbox"), PlaceHolder).Visible = True
                     DirectCast(e.Item.FindControl("plcToolRow1"), PlaceHolder).Visible = True
                 End If
 
-                If Not SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText2").ToString()) = "" Then
+                If Not WebHelpers.SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText2").ToString()) = "" Then
                     DirectCast(e.Item.FindControl("plcToolbox"), PlaceHolder).Visible = True
                     DirectCast(e.Item.FindControl("plcToolRow2"), PlaceHolder).Visible = True
                 End If
 
-                If Not SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText3").ToString()) = "" Then
+                If Not WebHelpers.SafeCastString(DirectCast(e.Item.DataItem, DataRowView)("ToolText3").ToString()) = "" Then
                     DirectCast(e.Item.FindControl("plcToolbox"), PlaceHolder).Visible = True
                     DirectCast(e.Item.FindControl("plcToolRow3"), PlaceHolder).Visible = True
                 End If

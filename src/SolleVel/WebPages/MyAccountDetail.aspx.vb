@@ -35,7 +35,7 @@ Partial Public Class CustomerDetailsPage
 
     Private Sub btnSaveDetails_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveDetails.Click
         Try
-            Dim Cart As New ShoppingCart
+            Dim Cart As New BusinessClasses.ShoppingCart
             If txtBillFirstName.Text = "" Or txtBillLastName.Text = "" Or txtBillAddr1.Text = "" Or txtBillCity.Text = "" Or ddlBillCountryID.SelectedValue = "0" Or ((ddlBillCountryID.SelectedValue = "1" Or ddlBillCountryID.SelectedValue = "2") And cmbBillStateProvince.SelectedValue = "69") Or cmbBillStateProvince.SelectedValue = "0" Or ((ddlBillCountryID.SelectedValue = "1" Or ddlBillCountryID.SelectedValue = "2") And txtBillPostalCode.Text.Length = 0) Or txtBillEmail.Text = "" Or txtBillPhone.Text = "" Then
                 MyError.Text = "All items with bold text need to be entered."
             End If
