@@ -66,6 +66,7 @@ Namespace SolleVel.BusinessClasses
                 Me.AddParameter("CartID", cartID)
                 Me.AddParameter("ItemID", itemID)
                 Me.AddParameter("Quantity", quantity)
+                Me.AddParameter("UnitOption", unitOption)
                 ' execute the stored procedure and return the new ID
                 Return CInt(Me.RunCommand(OutputType.ReturnValue))
 
