@@ -29,7 +29,7 @@ Public Class ERPHelper
             If row Is Nothing Then
                 Return 0
             End If
-            Return Convert.ToDouble(WebHelpers.SafeCastDecimal(row("UnitPrice")))
+            Return Convert.ToDouble(WebHelpers.SafeCastDecimal(row("Price")))
         Catch ex As Exception
             Throw ex
         End Try
@@ -46,7 +46,7 @@ Public Class ERPHelper
                 If WebHelpers.SafeCastInteger(row("QtyOnHand")) >= quantity Then
                     data.LeadTime = Today
                 Else
-                    data.LeadTime = CDate(row("ExpectedDate"))
+                    data.LeadTime = CDate(row("LeadTime"))
                 End If
             End If
             Return data
