@@ -60,4 +60,12 @@ INSERT INTO tblCustomers (CustomerID, UserID, Password, FirstName, LastName, Add
                           StateProvinceID, CountryID, PostalCode, Email, Phone, ERPCustID, CompanyID, ApprovedDealer)
 VALUES (1, 'admin', '\xb7bc3a1b04d9e165c6762b0a1cde5226df5b6a6a', 'Site', 'Admin', '100 Main Street', 'Los Angeles',
         5, 1, '90001', 'admin@shop.example', '555-0100', '', '1', false);
+-- An approved dealer with its ERP account C1001 (password 'dealer123') and a retail customer
+-- (password 'retail123').
+INSERT INTO tblCustomers (CustomerID, UserID, Password, FirstName, LastName, AddressLine1, City,
+                          StateProvinceID, CountryID, PostalCode, Email, Phone, ERPCustID, CompanyID, ApprovedDealer)
+VALUES (2, 'dealer', '\x5ae435e03b49ccc8e55d7679b5cf75d140365222', 'Northwind', 'Auto Supply', '200 Lake Street', 'Minneapolis',
+        23, 1, '55401', 'dealer@northwind.example', '555-0200', 'C1001', '1', true),
+       (3, 'retail', '\xa2d349bb19ce78dcfad3f3f585e639f196cbe9fa', 'Rita', 'Racer', '300 Oak Avenue', 'Madison',
+        49, 1, '53703', 'rita@racer.example', '555-0300', '', '1', false);
 SELECT setval(pg_get_serial_sequence('tblcustomers', 'customerid'), (SELECT max(CustomerID) FROM tblCustomers));
