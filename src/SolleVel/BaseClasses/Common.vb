@@ -546,6 +546,8 @@ Namespace SolleVel.BaseClasses
                         context.Response.Cookies("JE_CartID").Value = cartId.ToString()
                         ' The cart cookie lives 30 days, the same as the search cookie.
                         context.Response.Cookies("JE_CartID").Expires = Now.AddDays(30)
+                        ' ASP.NET shows a cookie set on the response in the request's cookies too; Mono does not.
+                        context.Request.Cookies.Set(context.Response.Cookies("JE_CartID"))
 
                         ' If We Cannot Create A Cookie, Then The Browser Is Probably Rejecting Cookies ...
 

@@ -14,6 +14,10 @@ Public Class Email
                 message.CC.Add(emailCC.Replace(";", ","))
             End If
             Dim client As New SmtpClient
+            ' Mono's SmtpClient ignores the configured delivery method, so it is applied here.
+            Dim settings As System.Net.Configuration.SmtpSection = ConfigurationManager.GetSection("system.net/mailSettings/smtp")
+            client.DeliveryMethod = settings.DeliveryMethod
+            client.PickupDirectoryLocation = settings.SpecifiedPickupDirectory.PickupDirectoryLocation
             client.Send(message)
         End Using
     End Sub

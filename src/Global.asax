@@ -1,0 +1,1 @@
+<%@ Application Language="VB" Inherits="ZenmeVo.Global_asax" %>
