@@ -1,0 +1,10 @@
+<%@ Page Language="VB" MasterPageFile="~/ZendaVex.master" Inherits="ZenmeVo.SolleVel.WebPages.ForgottenPassword" Title="Forgotten Password" %>
+<asp:Content ContentPlaceHolderID="ContentPlaceHolder" runat="server">
+<h1>Forgotten Password</h1>
+<form id="frmForgottenPW" runat="server">
+<asp:Label ID="MyError" runat="server" EnableViewState="false" />
+<p><b>Email Address:</b> <asp:TextBox ID="txtEmail" runat="server" />
+<asp:RequiredFieldValidator ID="txtEmailValidator" runat="server" ControlToValidate="txtEmail" Text="*" /></p>
+<asp:ImageButton ID="btnEmailPW" runat="server" AlternateText="Send Password" />
+</form>
+</asp:Content>
