@@ -15,7 +15,7 @@ $$;
 
 -- Adds an item (or more of it to the line with the same item and unit option).
 -- RETURN: the cart line id; -2 no such cart; -1 no such item; -6 item not active;
--- -3 item sold in singles only; -4 left/right item: left, right or set only; -5 set item: single or set only.
+-- -3 item sold in singles only (left or right asked); -4 left/right item: left, right or set only; -5 set item: single or set only.
 -- unitoption: 1 single, 2 set, 3 left, 4 right (0 or missing = 1).
 CREATE FUNCTION spwccartinsertcartitem(cartid integer DEFAULT NULL, itemid varchar DEFAULT NULL,
         quantity integer DEFAULT NULL, unitoption integer DEFAULT NULL) RETURNS integer LANGUAGE plpgsql AS $$
@@ -37,7 +37,8 @@ BEGIN
         RETURN -6;
     END IF;
     IF product.SetQuantity <= 1 THEN
-        IF unit <> 1 THEN RETURN -3; END IF;
+        IF unit NOT IN (1, 2) THEN RETURN -3; END IF;
+        unit := 1;   -- a set of an item sold singly is one piece (the bulk add sends 2 for every row)
     ELSIF product.StockL IS NOT NULL AND product.StockR IS NOT NULL THEN
         IF unit NOT IN (2, 3, 4) THEN RETURN -4; END IF;
     ELSIF unit NOT IN (1, 2) THEN
@@ -68,7 +69,8 @@ LANGUAGE sql AS $$
     SELECT i.CartItemID, i.CartItemID, i.ItemID, p.ProdDesc, p.ProductType,
            i.Quantity, i.UnitOption, coalesce(p.SetQuantity, 1), i.Price,
            i.Price * i.Quantity, r.Retail, r.Retail * i.Quantity,
-           p.StockSingle, p.StockSet, p.StockL, p.StockR
+           coalesce(p.StockSingle, CASE WHEN i.Price < 0 THEN i.Quantity END),   -- a coupon line is always at hand
+           p.StockSet, p.StockL, p.StockR
     FROM tblCartItems i
     LEFT JOIN tblProducts p ON p.ItemID = i.ItemID
     CROSS JOIN LATERAL (SELECT coalesce(CASE WHEN i.UnitOption = 2

@@ -43,7 +43,7 @@ Public Class CartCoreTests
     <Theory>
     <InlineData("NO-SUCH-ITEM", 1, -1)>
     <InlineData("PK-3800", 1, -6)>
-    <InlineData("GK-4000", 2, -3)>
+    <InlineData("GK-4000", 3, -3)>
     <InlineData("RA-1550L", 1, -4)>
     <InlineData("PS-4030", 3, -5)>
     Public Sub InsertCartItemRefusesWithTheCodeAddToCartReads(itemID As String, unitOption As Integer, code As Integer)

@@ -549,6 +549,7 @@ Namespace SolleVel.BusinessClasses
                     Dim mySystemDate As Date = DateTime.Now
                     Dim myMasPriceCode As Integer = 0
                     For Each dr As DataRow In dsCartItems.Tables(0).Rows
+                        myMASItemKey = 0
                         dsPriceInfo = wsMasterService.GetItemInfo(WebHelpers.SafeCastString(myMas500User), WebHelpers.SafeCastString(dr("ItemID")).Trim, myMASPriceClass, WebHelpers.SafeCastInteger(dr("Quantity")))
 
                         If dsPriceInfo.Tables("ItemInfo").Rows.Count > 0 Then
