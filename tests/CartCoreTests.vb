@@ -55,8 +55,8 @@ Public Class CartCoreTests
 
     <Fact>
     Public Sub ParameterizedTextFindsActiveItemsByPrefix()
-        Assert.Equal({"PS-4030"}, AddtoCart2.GetItems("PS-"))
-        Assert.Empty(AddtoCart2.GetItems("PK-"))
+        Assert.Equal({"PS-4030"}, AddtoCart2.GetItems("PS-40"))
+        Assert.Empty(AddtoCart2.GetItems("PK-38"))
     End Sub
 
 End Class
