@@ -162,9 +162,10 @@ Public Class PMIWS
         Return data
     End Function
 
+    ' Ids match in any case, as in the ERP's database.
     Private Function FindRow(ByVal table As DataTable, ByVal column As String, ByVal value As String) As DataRow
         For Each row As DataRow In table.Rows
-            If CStr(row(column)) = value Then Return row
+            If String.Equals(CStr(row(column)), value, StringComparison.OrdinalIgnoreCase) Then Return row
         Next
         Return Nothing
     End Function
