@@ -138,26 +138,35 @@ CREATE FUNCTION spwccartreturncartcheckoutstepid(cartid integer DEFAULT NULL) RE
 $$;
 
 -- SubTotal = lines with a price of 0 or more; Discount = lines below 0 (coupons);
--- TaxAmount = (SubTotal + Discount) times the ship-to state's rate unless TaxExempt;
--- GrandTotal = SubTotal + Discount + ShipCost + taxes. No rate is kept for GST/PST/HST: they stay 0.
+-- TaxAmount = (SubTotal + Discount) times the ship-to state's rate unless TaxExempt, and GST, PST and HST
+-- at the ship-to province's rates; GrandTotal = SubTotal + Discount + ShipCost + taxes.
+-- A cart at step 3 moves to step 4 (the review page reads the totals it may order).
 CREATE FUNCTION spwccartupdatecarttotals(cartid integer DEFAULT NULL) RETURNS void LANGUAGE plpgsql AS $$
 #variable_conflict use_column
 DECLARE
     sales numeric;
     coupons numeric;
-    tax numeric;
+    rates tblStateProvinces%ROWTYPE;
+    taxable numeric;
+    exempt boolean;
 BEGIN
     SELECT coalesce(sum(Price * Quantity) FILTER (WHERE Price >= 0), 0),
            coalesce(sum(Price * Quantity) FILTER (WHERE Price < 0), 0)
         INTO sales, coupons
         FROM tblCartItems WHERE CartID = $1;
-    SELECT CASE WHEN c.TaxExempt = 0 THEN round(greatest(sales + coupons, 0) * coalesce(s.TaxRate, 0), 2) ELSE 0 END
-        INTO tax
-        FROM tblCarts c LEFT JOIN tblStateProvinces s ON s.StateProvinceID = c.ShipStateProvinceID
+    SELECT s.* INTO rates FROM tblCarts c JOIN tblStateProvinces s ON s.StateProvinceID = c.ShipStateProvinceID
         WHERE c.CartID = $1;
-    UPDATE tblCarts SET SubTotal = sales, Discount = coupons, TaxAmount = coalesce(tax, 0),
-           GSTTaxAmount = 0, PSTTaxAmount = 0, HSTTaxAmount = 0,
-           GrandTotal = sales + coupons + ShipCost + coalesce(tax, 0)
+    SELECT TaxExempt <> 0 INTO exempt FROM tblCarts WHERE CartID = $1;
+    taxable := CASE WHEN exempt THEN 0 ELSE greatest(sales + coupons, 0) END;
+    UPDATE tblCarts SET SubTotal = sales, Discount = coupons,
+           TaxAmount = round(taxable * coalesce(rates.TaxRate, 0), 2),
+           GSTTaxAmount = round(taxable * coalesce(rates.GSTRate, 0), 2),
+           PSTTaxAmount = round(taxable * coalesce(rates.PSTRate, 0), 2),
+           HSTTaxAmount = round(taxable * coalesce(rates.HSTRate, 0), 2),
+           GrandTotal = sales + coupons + ShipCost + round(taxable * coalesce(rates.TaxRate, 0), 2)
+                      + round(taxable * coalesce(rates.GSTRate, 0), 2) + round(taxable * coalesce(rates.PSTRate, 0), 2)
+                      + round(taxable * coalesce(rates.HSTRate, 0), 2),
+           CheckoutStepID = CASE WHEN CheckoutStepID = 3 THEN 4 ELSE CheckoutStepID END
         WHERE CartID = $1;
 END $$;
 

@@ -1,0 +1,398 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' The checkout over HTTP (billing and shipping, shipping options, review and payment, receipts), the
+''' checkout steps the procedures keep, and the UPS quote under the shipping options. In the collection
+''' of the class that stops the MAS500 stand-in, which prices the dealer's cart.
+''' </summary>
+<Collection("MAS500 stopped")>
+Public Class CheckoutTests
+
+    Private Const P As String = "ctl00$ContentPlaceHolder$"
+    Private Const Visa As String = "4111111111111111"
+
+    Private Shared Function Attribute(tag As String, name As String) As String
+        Return WebUtility.HtmlDecode(Regex.Match(tag, "\s" & name & "=""([^""]*)""").Groups(1).Value)
+    End Function
+
+    ' What the page's form posts as it stands (enabled text boxes, ticked boxes, chosen options),
+    ' with the given control ids set to new values (Nothing leaves the field out).
+    Private Shared Function Form(html As String, ParamArray changes() As String) As Dictionary(Of String, String)
+        Dim fields As New Dictionary(Of String, String)
+        For Each m As Match In Regex.Matches(html, "<input[^>]*>")
+            Dim type = Attribute(m.Value, "type").ToLower
+            If m.Value.Contains("disabled") OrElse type = "hidden" OrElse type = "image" OrElse type = "submit" Then Continue For
+            If (type = "checkbox" OrElse type = "radio") AndAlso Not m.Value.Contains("checked") Then Continue For
+            fields(Attribute(m.Value, "name")) = If(type = "checkbox", "on", Attribute(m.Value, "value"))
+        Next
+        For Each m As Match In Regex.Matches(html, "<select([^>]*)>(.*?)</select>", RegexOptions.Singleline)
+            If m.Groups(1).Value.Contains("disabled") Then Continue For
+            Dim chosen = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*>")
+            If Not chosen.Success Then chosen = Regex.Match(m.Groups(2).Value, "<option[^>]*>")
+            If chosen.Success Then fields(Attribute(m.Groups(1).Value, "name")) = Attribute(chosen.Value, "value")
+        Next
+        For i = 0 To changes.Length - 1 Step 2
+            If changes(i + 1) Is Nothing Then fields.Remove(P & changes(i)) Else fields(P & changes(i)) = changes(i + 1)
+        Next
+        Return fields
+    End Function
+
+    ' Clicks the page's Continue button (the image button every checkout page has).
+    Private Shared Function ContinueCheckout(site As Site, ParamArray changes() As String) As String
+        Dim fields = Form(site.Html, changes)
+        fields(P & "btnContinueCheckout.x") = "5"
+        fields(P & "btnContinueCheckout.y") = "5"
+        Return site.PostBack(fields)
+    End Function
+
+    ' Picks a value in an AutoPostBack list.
+    Private Shared Function Pick(site As Site, list As String, value As String) As String
+        Dim fields = Form(site.Html, list, value)
+        fields("__EVENTTARGET") = P & list
+        Return site.PostBack(fields)
+    End Function
+
+    Private Shared Function Message(site As Site) As String
+        Return Regex.Match(site.Html, "id=""ctl00_ContentPlaceHolder_MyError""[^>]*>(.*?)</span>", RegexOptions.Singleline).Groups(1).Value
+    End Function
+
+    Private Shared Function Options(site As Site, list As String) As String()
+        Dim tag = Regex.Match(site.Html, "<select[^>]*name=""" & Regex.Escape(P & list) & """.*?</select>", RegexOptions.Singleline).Value
+        Return Regex.Matches(tag, "<option[^>]*>([^<]*)</option>").Cast(Of Match).Select(Function(m) WebUtility.HtmlDecode(m.Groups(1).Value)).ToArray()
+    End Function
+
+    ' The shipping choices offered: value ("key-price") by text.
+    Private Shared Function Choices(site As Site) As Dictionary(Of String, String)
+        Return Regex.Matches(site.Html, "value=""([^""]*)""[^>]*/><label for=""[^""]*"">([^<]*)</label>").Cast(Of Match) _
+            .ToDictionary(Function(m) WebUtility.HtmlDecode(m.Groups(2).Value), Function(m) m.Groups(1).Value)
+    End Function
+
+    ' A signed-in customer ("retail" or "dealer") with the items ("2 GK-4000") in the cart, who has
+    ' clicked Checkout on the cart page and sees the billing and shipping form.
+    Private Shared Function AtBilling(user As String, ParamArray items() As String) As Site
+        Dim site = CartTests.SignedIn(user, user & "123")
+        For Each item In items
+            CartTests.AddItem(site, item.Split(" "c)(1), CInt(item.Split(" "c)(0)))
+        Next
+        site.GetPage("/ShoppingCart.aspx")
+        Dim fields = Form(site.Html)
+        fields(P & "CheckoutBtn.x") = "5"
+        fields(P & "CheckoutBtn.y") = "5"
+        site.PostBack(fields)
+        Assert.Contains("/SecureSSL/CheckoutBillingShipping.aspx", site.Url)
+        Return site
+    End Function
+
+    Private Shared Function PayByCard(site As Site, number As String) As String
+        Return ContinueCheckout(site, "CCType", "5", "CCName", "Rita Racer", "CCNumber", number, "CCMonth", "12", "CCYear", "30", "CCCSCNumber", "123")
+    End Function
+
+    Private Shared Function OrderID(site As Site) As Integer
+        Assert.Contains("/SecureSSL/CheckoutReceipt.aspx?OrderID=", site.Url)
+        Return CInt(site.Url.Split("="c).Last())
+    End Function
+
+    Private Shared Function Query(sql As String, ParamArray values() As Object) As Object
+        Using connection As New SqlClient.SqlConnection(System.Configuration.ConfigurationManager.AppSettings("ConnectionString"))
+            connection.Open()
+            Dim command As New SqlClient.SqlCommand(sql, connection)
+            For i = 0 To values.Length - 1
+                command.Parameters.AddWithValue("@V" & i, values(i))
+            Next
+            Return command.ExecuteScalar()
+        End Using
+    End Function
+
+    ' The mails written since the given time about the order: headers and decoded body.
+    Private Shared Function OrderMails(since As Date, orderID As Integer) As List(Of String)
+        Return Site.MailsSince(since).Where(Function(m) Regex.IsMatch(m, "Subject: .*#:" & orderID & "\b")).Select(Function(m)
+                   Dim body = m.Substring(m.IndexOf(vbCrLf & vbCrLf) + 4)
+                   Return m.Substring(0, m.IndexOf(vbCrLf & vbCrLf)) & vbCrLf & Text.Encoding.UTF8.GetString(Convert.FromBase64String(body))
+               End Function).ToList()
+    End Function
+
+    ' Jobs 24, 25, 29, 30, 31, 32, 34, 35: a whole checkout as the retail customer does it.
+    <Fact>
+    Public Sub RetailCustomerChecksOutFromCartToReceiptAndMails()
+        Dim start = Now.AddSeconds(-1)
+        Dim site = AtBilling("retail", "2 GK-4000", "1 PS-4030")
+        Dim cartID = CartTests.CartID(site)
+        Dim filled = Form(site.Html)
+        Assert.Equal({"Rita", "300 Oak Avenue", "Rita", "300 Oak Avenue", "1", "49", "53703"},
+                     {"txtBillFirstName", "txtBillAddr1", "txtShipFirstName", "txtShipAddr1", "ddlShipCountryID", "cmbShipStateProvince", "txtShipPostalCode"}.Select(Function(id) filled(P & id)))
+
+        ContinueCheckout(site)
+        Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
+        Dim offered = Choices(site)
+        Assert.Equal("3-7", offered("Ground Service - ($7.00)"))   ' subtotal 138.90, under 150
+        Dim twoDay = offered.Single(Function(c) c.Key.StartsWith("Express 2-Day Service")).Value
+        Assert.True(offered.Keys.Any(Function(k) k.StartsWith("Express 3-Day Service")) AndAlso offered.Keys.Any(Function(k) k.StartsWith("Overnight Service")))
+        Assert.Matches("Estimated Ship Date: <span[^>]*>\d\d/\d\d/\d{4}<", site.Html)
+
+        ContinueCheckout(site, "rblShippingOptions", twoDay, "chkShipComplete", "on")
+        Assert.Contains("/SecureSSL/CheckoutReviewPayment.aspx", site.Url)
+        Assert.Equal(4, New ShoppingCart().ReturnCartCheckoutStepID(cartID))
+        Dim shipCost = CDec(twoDay.Split("-"c)(1))
+        For Each shown In {"Rita Racer", "Madison, WI", "UPS 2nd Day Air", "$138.90", shipCost.ToString("C", Globalization.CultureInfo.GetCultureInfo("en-US"))}
+            Assert.Contains(shown, site.Html)
+        Next
+
+        PayByCard(site, Visa)
+        Dim order = OrderID(site)
+        Assert.Contains("Thank you for shopping", site.Html)
+        Assert.Contains("2 Each", site.Html)
+        Dim details = New Orders().ReturnOrderDetails(order)
+        Assert.Equal(3, details.CustomerID)
+        Assert.Equal("Credit Card", details.PaymentMethodDesc)
+        Assert.Equal(138.9D + shipCost, details.GrandTotal)
+        Assert.Equal(Visa, New Cryptography().RSADecrypt(CStr(Query("SELECT CCNumber FROM tblOrders WHERE OrderID = @V0", order))))
+        Assert.Equal(0, New ShoppingCart().ReturnCartValidity(cartID))
+
+        Dim mails = OrderMails(start, order)
+        Assert.Equal(2, mails.Count)
+        Assert.Contains(mails, Function(m) m.Contains("To: rita@racer.example") AndAlso m.Contains("Redline Parts Order Confirmation #:" & order) AndAlso m.Contains("GK-4000 - Head gasket"))
+        Assert.Contains(mails, Function(m) m.Contains("To: orders@redline-parts.example"))
+
+        site.GetPage("/SecureSSL/CheckoutReceiptPrintable.aspx?OrderID=" & order)
+        Assert.Contains("Rita Racer", site.Html)
+        Assert.DoesNotContain("pageTracker", site.Html)
+    End Sub
+
+    ' Jobs 24, 27, 29, 30, 33: the dealer's locked form, a drop-ship address, the UPS ground quote and
+    ' payment on open account.
+    <Fact>
+    Public Sub DealerDropShipsAndPaysOnOpenAccount()
+        Dim start = Now.AddSeconds(-1)
+        Dim site = AtBilling("dealer", "2 PS-4030")
+        Assert.Contains(P & "txtPONumber", site.Html)
+        Assert.False(Form(site.Html).ContainsKey(P & "txtBillAddr1"))   ' locked
+        Assert.Contains("Enter Drop Ship Address ($10.00)", Options(site, "ddlShipFavAddr"))
+
+        Pick(site, "ddlShipFavAddr", "1")
+        Assert.True(Form(site.Html).ContainsKey(P & "txtShipAddr1"))
+        Assert.False(Form(site.Html).ContainsKey(P & "txtBillAddr1"))
+        Dim dropShip = {"txtPONumber", "PO-77", "txtShipFirstName", "Dana", "txtShipLastName", "Drop", "txtShipAddr1", "9 Drop Lane", "txtShipCity", "Chicago", "cmbShipStateProvince", "13", "txtShipPostalCode", "60601"}
+        ContinueCheckout(site, dropShip.Concat({"chkShipToBilling", "on"}).ToArray())
+        Assert.Contains("You have 'Ship Items To My Billing Address' checked", Message(site))
+        ContinueCheckout(site, dropShip.Concat({"chkShipToBilling", Nothing}).ToArray())
+        Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
+
+        Dim ground = Choices(site).Single(Function(c) c.Key.StartsWith("Ground Service")).Value
+        Assert.True(CDec(ground.Split("-"c)(1)) > 0)   ' the UPS quote, not the flat retail charge
+        ContinueCheckout(site, "rblShippingOptions", ground)
+        Assert.Contains(P & "chkOpenAccount", site.Html)
+
+        ContinueCheckout(site, "chkOpenAccount", "on")
+        Dim order = OrderID(site)
+        Assert.Contains("Open Account", site.Html)
+        Dim details = New Orders().ReturnOrderDetails(order)
+        Assert.Equal({"2", "PO-77", "9 Drop Lane", "IL"}, {CStr(details.PaymentMethodID), details.PONumber, details.ShipAddressLine1, details.ShipStateProvinceAbbr})
+        Assert.Equal(CDec(ground.Split("-"c)(1)), details.ShipCost)
+        Assert.Equal("", CStr(Query("SELECT CCNumber FROM tblOrders WHERE OrderID = @V0", order)))
+        Assert.Contains(OrderMails(start, order), Function(m) m.Contains("For PO#:PO-77"))
+    End Sub
+
+    ' Job 25
+    <Theory>
+    <InlineData("txtBillEmail", "", "All items with bold text need to be entered.")>
+    <InlineData("txtShipAddr1", "1 Other Street", "Billing And Shipping Information MUST Match For ALL New Online Accounts.")>
+    Public Sub BillingAndShippingRefusesWithItsMessage(field As String, value As String, expected As String)
+        Dim site = AtBilling("retail", "1 GK-4000")
+        ContinueCheckout(site, field, value)
+        Assert.Contains("/SecureSSL/CheckoutBillingShipping.aspx", site.Url)
+        Assert.Contains(expected, Message(site))
+        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(CartTests.CartID(site)))
+    End Sub
+
+    ' Jobs 25, 29: a cart saved with a ship country above 5 gets only the international choices, and the
+    ' form refuses it afterwards.
+    <Fact>
+    Public Sub ShippingAbroadGetsInternationalChoicesThenIsRefused()
+        Dim site = AtBilling("retail", "1 GK-4000")
+        Pick(site, "ddlBillCountryID", "6")
+        ContinueCheckout(site)
+        Assert.Contains("International Shipping", site.Html)
+        Assert.Equal({"17-0.00", "18-0.00", "21-0.00"}, Choices(site).Values)
+        Assert.Matches("checked=""checked"" value=""21-0.00""|value=""21-0.00""[^>]*checked", site.Html)
+
+        site.GetPage("/SecureSSL/CheckoutBillingShipping.aspx")
+        ContinueCheckout(site)
+        Assert.Contains("International shipping cannot be processed from the website.", Message(site))
+    End Sub
+
+    ' Job 26
+    <Theory>
+    <InlineData("2", "---Select Province---", "Ontario")>
+    <InlineData("1", "---Select State---", "Wisconsin")>
+    <InlineData("6", "---Not Applicable---", Nothing)>
+    Public Sub CountryChangeRebuildsBothStateLists(country As String, first As String, member As String)
+        Dim site = AtBilling("retail", "1 GK-4000")
+        Pick(site, "ddlBillCountryID", country)
+        Assert.Equal(country, Form(site.Html)(P & "ddlShipCountryID"))
+        For Each list In {"cmbBillStateProvince", "cmbShipStateProvince"}
+            Dim states = Options(site, list)
+            Assert.Equal(first, states(0))
+            If member Is Nothing Then Assert.Single(states) Else Assert.Contains(member, states)
+        Next
+    End Sub
+
+    ' Job 30
+    <Theory>
+    <InlineData("49", "1", "chkOvernightSat chkOvernightAM", "Saturday Delivery and Early AM service cannot both be selected.")>
+    <InlineData("49", "8", "chkOvernightSat", "Saturday and Early AM services are only avaliable with Overnight Shipping.")>
+    <InlineData("49", "1", "chkOvernightAM chkCollectAccount", "Saturday and Early AM services cannot be used with a collect shipping account.")>
+    <InlineData("2", "3", "", "Ground Service Not Avaliable, Please Choose 2-Day Service.")>
+    Public Sub ShippingOptionsRefuseWithTheirMessage(state As String, key As String, boxes As String, expected As String)
+        Dim site = AtBilling("retail", "1 GK-4000")
+        ContinueCheckout(site, "cmbBillStateProvince", state, "cmbShipStateProvince", state)
+        Dim choice = Choices(site).Values.First(Function(v) v.StartsWith(key & "-"))
+        Dim changes As New List(Of String) From {"rblShippingOptions", choice}
+        For Each box In boxes.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+            changes.AddRange({box, "on"})
+        Next
+        ContinueCheckout(site, changes.ToArray())
+        Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
+        Assert.Contains(expected, Message(site))
+        Assert.Equal(2, New ShoppingCart().ReturnCartCheckoutStepID(CartTests.CartID(site)))
+    End Sub
+
+    ' Jobs 31, 34: Canada gets the ship-cost grid with the surcharge (UPS is not asked about a light cart),
+    ' the currency note, and its provincial tax on the receipt.
+    <Fact>
+    Public Sub CanadianOrderShowsTheCurrencyNoteAndProvincialTax()
+        Dim site = AtBilling("retail", "1 GK-4000")
+        Pick(site, "ddlBillCountryID", "2")
+        ContinueCheckout(site, "cmbBillStateProvince", "60", "cmbShipStateProvince", "60", "txtBillPostalCode", "M5V 2T6", "txtShipPostalCode", "M5V 2T6")
+        Assert.Equal("2-14.24", Choices(site)("Express 3-Day Service - ($14.24)"))   ' 12.95 x 1.10
+        ContinueCheckout(site, "rblShippingOptions", "3-7")
+        Assert.Contains("will be converted to Canadian", site.Html)
+        PayByCard(site, Visa)
+        OrderID(site)
+        Assert.Contains("HST:$3.24", site.Html)   ' 13% of 24.95
+        Assert.DoesNotContain("lblTaxAmount", site.Html)
+    End Sub
+
+    ' Jobs 31, 32
+    <Fact>
+    Public Sub ReviewRefusesABadCardAndATotalBelowZero()
+        Dim site = AtBilling("retail", "1 GK-4000")
+        ContinueCheckout(site)
+        ContinueCheckout(site, "rblShippingOptions", "3-7")
+        PayByCard(site, "4111111111111112")
+        Assert.Equal("Invalid Credit Card Information (Verify Numbers and Card Type)", Message(site))
+        Assert.Equal(1, New ShoppingCart().ReturnCartValidity(CartTests.CartID(site)))
+
+        Query("INSERT INTO tblCoupons (CouponID, CouponName, CouponAmount) VALUES (@V0, @V1, @V2) ON CONFLICT DO NOTHING", "TAKE100", "$100 off", 100D)
+        CartTests.Add(site, New Dictionary(Of String, String) From {{"CouponIDText", "TAKE100"}})
+        site.GetPage("/SecureSSL/CheckoutReviewPayment.aspx")
+        Assert.Contains("You Cannot Complete An Order With A Cart Total Less Then $0.00", Message(site))
+        Assert.DoesNotContain(P & "btnContinueCheckout", site.Html)
+    End Sub
+
+    ' Jobs 24, 31, 34: the pages send a visitor who is not signed in, or a cart not at their step, back
+    ' to the cart with its message.
+    <Theory>
+    <InlineData("CheckoutBillingShipping.aspx", False, "Error Verifying User Login")>
+    <InlineData("CheckoutBillingShipping.aspx", True, "Begin checkout from shopping cart")>
+    <InlineData("CheckoutReviewPayment.aspx", True, "Begin checkout from shopping cart")>
+    <InlineData("CheckoutReceipt.aspx?OrderID=1001", False, "Error Verifying User Login")>
+    Public Sub CheckoutPagesSendBackToTheCart(page As String, signedIn As Boolean, expected As String)
+        Dim site = If(signedIn, CartTests.SignedIn("retail", "retail123"), CartTests.Visitor())
+        CartTests.AddItem(site, "GK-4000", 1)
+        site.GetPage("/SecureSSL/" & page)
+        Assert.Contains("/ShoppingCart.aspx?CartItemAdded=", site.Url)
+        Assert.Contains(expected, WebUtility.UrlDecode(site.Url))
+    End Sub
+
+    ' Jobs 34, 35
+    <Theory>
+    <InlineData("CheckoutReceipt.aspx")>
+    <InlineData("CheckoutReceiptPrintable.aspx")>
+    Public Sub ReceiptIsShownToItsCustomerOnly(page As String)
+        Dim site = CartTests.SignedIn("retail", "retail123")
+        site.GetPage("/SecureSSL/" & page & "?OrderID=1001&OrderReview=1")
+        Assert.Contains("Rita Racer", site.Html)
+        Assert.Contains("$89.00", site.Html)
+        Assert.DoesNotContain("Thank you for shopping", site.Html)
+
+        site = CartTests.SignedIn("dealer", "dealer123")
+        site.GetPage("/SecureSSL/" & page & "?OrderID=1001")
+        Assert.Contains("DefaultError.aspx", site.Url)
+        Assert.DoesNotContain("Rita Racer", site.Html)
+    End Sub
+
+    ' The steps the procedures keep: the form's save puts the cart at 2, the ship method at 3, and the
+    ' review's totals raise 3 (only 3) to 4.
+    <Fact>
+    Public Sub ProceduresAdvanceTheCheckoutStep()
+        Dim cart As New ShoppingCart
+        Dim cartID = cart.InsertCartID()
+        cart.InsertCartItem(cartID, "GK-4000", 1, 1)
+        cart.UpdateCartCheckoutStepID(cartID, 1)
+        cart.UpdateCartDetailsFromCheckout(cartID, cart.ReturnCartDetails(cartID))
+        Assert.Equal(2, cart.ReturnCartCheckoutStepID(cartID))
+        cart.UpdateCartTotals(cartID)
+        Assert.Equal(2, cart.ReturnCartCheckoutStepID(cartID))
+        cart.UpdateCartShipMethodID(cartID, 3, True, 7D)
+        Assert.Equal(3, cart.ReturnCartCheckoutStepID(cartID))
+        cart.UpdateCartTotals(cartID)
+        Assert.Equal(4, cart.ReturnCartCheckoutStepID(cartID))
+        Assert.Equal(24.95D + 7D, cart.ReturnCartDetails(cartID).GrandTotal)
+    End Sub
+
+    ' The quote under the shipping options, with UPS played by a listener: the UPS-rated lines go as
+    ' packages of at most 50 lb and the rest of the sales amount to the grid; an error answer leaves the
+    ' grid alone, for the whole amount.
+    <Theory>
+    <InlineData(False, 17.95, 34.95, 51.95, 73.95)>
+    <InlineData(True, 24.95, 39.95, 54.95, 79.95)>
+    Public Sub QuoteSendsFiftyPoundPackagesToUPSAndFallsBackOnTheGrid(upsFails As Boolean, ground As Double, threeDay As Double, twoDay As Double, overnight As Double)
+        Dim cart As New ShoppingCart
+        Dim cartID = cart.InsertCartID()
+        cart.InsertCartItem(cartID, "PS-4030", 100, 1)   ' 1.2 lb each: 120 lb, rated by UPS
+        cart.InsertCartItem(cartID, "GK-4000", 1, 1)     ' 0.5 lb: 24.95 priced by the grid
+        cart.UpdateCartTotals(cartID)
+
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim url = "http://127.0.0.1:" & CType(probe.LocalEndpoint, IPEndPoint).Port & "/ups/"
+        probe.Stop()
+        Dim config = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(config, "<configuration><appSettings><add key=""ConnectionString"" value=""" & System.Configuration.ConfigurationManager.AppSettings("ConnectionString") &
+            """ /><add key=""UPSRatesNServiceURL"" value=""" & url & """ /><add key=""ShipSurchargePct"" value=""1.10"" /></appSettings></configuration>")
+        Dim domain = AppDomain.CreateDomain("UPS quote", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
+
+        Dim answer = "<RatingServiceSelectionResponse><Response><ResponseStatusCode>" & If(upsFails, "0</ResponseStatusCode><Error><ErrorSeverity>Hard</ErrorSeverity><ErrorCode>111210</ErrorCode><ErrorDescription>Unavailable</ErrorDescription></Error></Response>",
+            "1</ResponseStatusCode></Response>" & String.Concat({"03|10.00", "12|20.00", "02|30.00", "13|40.00"}.Select(Function(r) "<RatedShipment><Service><Code>" & r.Split("|"c)(0) & "</Code></Service><TotalCharges><MonetaryValue>" & r.Split("|"c)(1) & "</MonetaryValue></TotalCharges></RatedShipment>"))) & "</RatingServiceSelectionResponse>"
+        Dim request As String = Nothing
+        Dim quote As Double()
+        Using listener As New HttpListener
+            listener.Prefixes.Add(url)
+            listener.Start()
+            Dim serving = Threading.Tasks.Task.Run(Sub()
+                                                       Dim context = listener.GetContext()
+                                                       request = New IO.StreamReader(context.Request.InputStream).ReadToEnd()
+                                                       Dim bytes = Text.Encoding.UTF8.GetBytes(answer)
+                                                       context.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                                                       context.Response.Close()
+                                                   End Sub)
+            quote = CType(domain.CreateInstanceAndUnwrap(GetType(Quoter).Assembly.FullName, GetType(Quoter).FullName), Quoter).Quote(cartID, 8924.95)
+            serving.Wait(5000)
+        End Using
+        AppDomain.Unload(domain)
+        Assert.Equal({50D, 50D, 20D}, Regex.Matches(request, "<Weight>([^<]*)</Weight>").Cast(Of Match).Select(Function(m) CDec(m.Groups(1).Value)))
+        Assert.Equal({ground, threeDay, twoDay, overnight}, quote.Select(Function(d) Math.Round(d, 2)))
+    End Sub
+
+    ' Quotes in the application domain given the test's settings (UPS at the listener).
+    Public Class Quoter
+        Inherits MarshalByRefObject
+
+        Public Function Quote(cartID As Integer, salesAmount As Double) As Double()
+            Dim prices = New Shipping().ReturnTotalShipQuote(cartID, salesAmount, New ShoppingCart().ReturnCartItemsWRTQ(cartID), "WI", "53151", "53703", False)
+            Return {prices.UPSGrnd, prices.UPS3Day, prices.UPS2Day, prices.UPSNextDay}
+        End Function
+    End Class
+
+End Class
