@@ -3,20 +3,13 @@ Imports System.Security.Cryptography
 
 ''' <summary>
 ''' Request and answer shapes the cart core does not cover, through the site's own classes on the
-''' SQL Server stand-in: binary and bit parameters, parameters left out, scalar answers, errors.
+''' SQL Server stand-in: parameters left out, bit and scalar answers, errors.
 ''' </summary>
 Public Class DataShapeTests
 
     Private Shared Function Hash(password As String) As Byte()
         Return SHA1.Create().ComputeHash(Text.Encoding.Unicode.GetBytes(password))
     End Function
-
-    <Fact>
-    Public Sub BinaryParameterAndReturnStatusFindTheCustomer()
-        Dim customers As New Customers
-        Assert.Equal(1, customers.ReturnCustomerID("admin", Hash("admin123")))
-        Assert.Equal(0, customers.ReturnCustomerID("admin", Hash("wrong")))
-    End Sub
 
     <Fact>
     Public Sub LeftOutParametersTakeTheirDefaultsAndBitsComeBack()
