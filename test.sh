@@ -5,7 +5,8 @@ cd "$(dirname "$0")"
 root=$(pwd)
 dotnet build tests/ZenmeVo.Tests.vbproj -v q -nologo || exit 1
 start/start.sh || exit 1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+runner=${packages%/}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
 (cd tests/bin && MONO_IOMAP=all mono "$runner" ZenmeVo.Tests.dll -noshadow "$@") | tee /tmp/zenmevo-tests.log
 start/stop.sh >/dev/null 2>&1
 summary=$(grep -E 'Total: [0-9]+' /tmp/zenmevo-tests.log | tail -1)
