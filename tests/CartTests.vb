@@ -69,15 +69,6 @@ Public Class CartTests
         Return site.PostBack(all)
     End Function
 
-    Private Shared Function Query(sql As String, cartID As Integer) As Object
-        Using connection As New SqlClient.SqlConnection(Configuration.ConfigurationManager.AppSettings("ConnectionString"))
-            connection.Open()
-            Dim command As New SqlClient.SqlCommand(sql, connection)
-            command.Parameters.AddWithValue("@CartID", cartID)
-            Return command.ExecuteScalar()
-        End Using
-    End Function
-
     ' Job 14
     <Fact>
     Public Sub AddingAnItemOpensTheCartWithIt()
@@ -282,7 +273,7 @@ Public Class CartTests
         site.GetPage("/ShoppingCart.aspx")
         Dim html = CartPost(site, Row(site.Html, "RA-1550L") & "btnLostSale", "Lost Sale")
         Assert.Contains("Thank you for helping us serve you better.", html)
-        Assert.Equal("RA-1550L 5 P", CStr(Query("SELECT ItemID + ' ' + Quantity::text + ' ' + ItemPlacedID FROM tblLostSales WHERE CartID = @CartID", CartID(site))))
+        Assert.Equal("RA-1550L 5 P", CStr(Query("SELECT ItemID + ' ' + Quantity::text + ' ' + ItemPlacedID FROM tblLostSales WHERE CartID = @V0", CartID(site))))
     End Sub
 
     ' Jobs 22 and 23

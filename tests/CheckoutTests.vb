@@ -93,17 +93,6 @@ Public Class CheckoutTests
         Return CInt(site.Url.Split("="c).Last())
     End Function
 
-    Private Shared Function Query(sql As String, ParamArray values() As Object) As Object
-        Using connection As New SqlClient.SqlConnection(System.Configuration.ConfigurationManager.AppSettings("ConnectionString"))
-            connection.Open()
-            Dim command As New SqlClient.SqlCommand(sql, connection)
-            For i = 0 To values.Length - 1
-                command.Parameters.AddWithValue("@V" & i, values(i))
-            Next
-            Return command.ExecuteScalar()
-        End Using
-    End Function
-
     ' The mails written since the given time about the order: headers and decoded body.
     Private Shared Function OrderMails(since As Date, orderID As Integer) As List(Of String)
         Return Site.MailsSince(since).Where(Function(m) Regex.IsMatch(m, "Subject: .*#:" & orderID & "\b")).Select(Function(m)

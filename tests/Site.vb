@@ -75,3 +75,17 @@ Public Class Site
         Return Directory.GetFiles(folder, "*.eml").Where(Function(f) File.GetLastWriteTime(f) >= since).Select(Function(f) File.ReadAllText(f)).ToList()
     End Function
 End Class
+
+''' <summary>The tests' look into the database: the first value a query with @V0, @V1 ... gives.</summary>
+Public Module Database
+    Public Function Query(sql As String, ParamArray values() As Object) As Object
+        Using connection As New SqlClient.SqlConnection(System.Configuration.ConfigurationManager.AppSettings("ConnectionString"))
+            connection.Open()
+            Dim command As New SqlClient.SqlCommand(sql, connection)
+            For i = 0 To values.Length - 1
+                command.Parameters.AddWithValue("@V" & i, values(i))
+            Next
+            Return command.ExecuteScalar()
+        End Using
+    End Function
+End Module

@@ -59,17 +59,6 @@ Public Class WebServiceTests
         Return rows.Select(Function(r) CStr(r.Element(name))).ToArray()
     End Function
 
-    Private Shared Function Query(sql As String, ParamArray values() As Object) As Object
-        Using connection As New SqlClient.SqlConnection(System.Configuration.ConfigurationManager.AppSettings("ConnectionString"))
-            connection.Open()
-            Dim command As New SqlClient.SqlCommand(sql, connection)
-            For i = 0 To values.Length - 1
-                command.Parameters.AddWithValue("@V" & i, values(i))
-            Next
-            Return command.ExecuteScalar()
-        End Using
-    End Function
-
     ' A new order of the retail customer (status 1), with an ERP order id unless Nothing.
     Private Shared Function NewOrder(erpOrderID As String, Optional poNumber As String = "", Optional billEmail As String = "rita@racer.example",
                                      Optional shipEmail As String = "rita@racer.example") As Integer
