@@ -115,14 +115,7 @@ Public Class Customers
     Public Function ReturnERPCustomerDetails(ByVal erpCustID As String) As CustomerDetails
         Try
             Dim myDetails As New CustomerDetails
-            Dim pmiws As New PMIWSRef.PMIWS
-            Dim authentication As New PMIWSRef.AuthHeaderVB
-            pmiws.Credentials = System.Net.CredentialCache.DefaultCredentials
-            authentication.Username = WebHelpers.ReturnPMIWebServiceUN()
-            authentication.Password = WebHelpers.ReturnPMIWebServicePW()
-            pmiws.AuthHeaderVBValue = authentication
-
-            Dim dsCustomer As DataSet = pmiws.ReturnERPCustomerInfo(erpCustID)
+            Dim dsCustomer As DataSet = New ERPHelper().ReturnPMIWS().ReturnERPCustomerInfo(erpCustID)
             If dsCustomer.Tables.Count = 0 OrElse dsCustomer.Tables(0).Rows.Count = 0 Then
                 Return myDetails
             End If

@@ -5,15 +5,21 @@ Namespace SolleVel.BusinessClasses
 Public Class ERPHelper
     Inherits BaseClasses.DataLayer
 
-    Private Function ReturnItemStockAndPrice(ByVal custID As String, ByVal itemID As String) As DataRow
+    ''' <summary>
+    ''' The ERP's PMIWS service with the credentials and header every call needs.
+    ''' </summary>
+    Public Function ReturnPMIWS() As PMIWSRef.PMIWS
         Dim pmiws As New PMIWSRef.PMIWS
         Dim authentication As New PMIWSRef.AuthHeaderVB
         pmiws.Credentials = System.Net.CredentialCache.DefaultCredentials
         authentication.Username = WebHelpers.ReturnPMIWebServiceUN()
         authentication.Password = WebHelpers.ReturnPMIWebServicePW()
         pmiws.AuthHeaderVBValue = authentication
+        Return pmiws
+    End Function
 
-        Dim dsItems As DataSet = pmiws.ReturnItemStockAndPrices(custID, New String() {itemID})
+    Private Function ReturnItemStockAndPrice(ByVal custID As String, ByVal itemID As String) As DataRow
+        Dim dsItems As DataSet = ReturnPMIWS().ReturnItemStockAndPrices(custID, New String() {itemID})
         If dsItems.Tables.Count = 0 OrElse dsItems.Tables(0).Rows.Count = 0 Then
             Return Nothing
         End If
