@@ -4,8 +4,8 @@
 
 -- The customer's orders, newest first; MyOrders shows the status text (cell 2) and tracking number (cell 3).
 CREATE FUNCTION spwcorderreturncustomerorders(customerid integer DEFAULT NULL)
-RETURNS TABLE("OrderID" integer, "OrderDate" timestamp, "OrderStatusDesc" varchar, "ShipTrackingNumber" varchar,
-    "PONumber" varchar, "GrandTotal" numeric(19,4)) LANGUAGE sql AS $$
+RETURNS TABLE("OrderID" integer, "OrderDate" timestamp, "OrderStatusDesc" citext, "ShipTrackingNumber" citext,
+    "PONumber" citext, "GrandTotal" numeric(19,4)) LANGUAGE sql AS $$
     SELECT o.OrderID, o.OrderDate, s.OrderStatusDesc, o.ShipTrackingNumber, o.PONumber, o.GrandTotal
     FROM tblOrders o JOIN tblOrderStatus s ON s.OrderStatusID = o.OrderStatusID
     WHERE o.CustomerID = $1

@@ -17,7 +17,7 @@ $$;
 -- RETURN: the cart line id; -2 no such cart; -1 no such item; -6 item not active;
 -- -3 item sold in singles only (left or right asked); -4 left/right item: left, right or set only; -5 set item: single or set only.
 -- unitoption: 1 single, 2 set, 3 left, 4 right (0 or missing = 1).
-CREATE FUNCTION spwccartinsertcartitem(cartid integer DEFAULT NULL, itemid varchar DEFAULT NULL,
+CREATE FUNCTION spwccartinsertcartitem(cartid integer DEFAULT NULL, itemid citext DEFAULT NULL,
         quantity integer DEFAULT NULL, unitoption integer DEFAULT NULL) RETURNS integer LANGUAGE plpgsql AS $$
 #variable_conflict use_column
 DECLARE
@@ -216,12 +216,12 @@ LANGUAGE sql AS $$
 $$;
 
 -- RETURN = the StateProvinceID of an abbreviation such as 'CA' or 'ON' ('' gives 69, Not Applicable); 0 when unknown.
-CREATE FUNCTION spwcreturnstateprovinceid(abbr varchar DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
+CREATE FUNCTION spwcreturnstateprovinceid(abbr citext DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
     SELECT coalesce((SELECT min(StateProvinceID) FROM tblStateProvinces WHERE upper(Abbr) = upper(trim($1))), 0);
 $$;
 
 -- RETURN = the CountryID of an abbreviation ('USA', 'CAN' ...) or a country name; 0 when unknown.
-CREATE FUNCTION spwcreturncountryid(abbr varchar DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
+CREATE FUNCTION spwcreturncountryid(abbr citext DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
     SELECT coalesce((SELECT min(CountryID) FROM tblCountries
                      WHERE upper(trim($1)) IN (upper(Abbr), upper(CountryName))), 0);
 $$;

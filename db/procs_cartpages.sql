@@ -3,7 +3,7 @@
 
 -- Adds a coupon to the cart as one line of -CouponAmount (once per cart).
 -- RETURN: the cart line id; -2 no such cart; -1 no such coupon, not active, not yet issued or expired.
-CREATE FUNCTION spwccartinsertcartitemcoupon(cartid integer DEFAULT NULL, couponid varchar DEFAULT NULL)
+CREATE FUNCTION spwccartinsertcartitemcoupon(cartid integer DEFAULT NULL, couponid citext DEFAULT NULL)
 RETURNS integer LANGUAGE plpgsql AS $$
 #variable_conflict use_column
 DECLARE
@@ -29,20 +29,21 @@ BEGIN
 END $$;
 
 -- Records a lost sale; RETURN = its id.
-CREATE FUNCTION spwccartinsertcartitemlostsale(cartid integer DEFAULT NULL, itemid varchar DEFAULT NULL,
-        quantity integer DEFAULT NULL, itemplacedid varchar DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
+CREATE FUNCTION spwccartinsertcartitemlostsale(cartid integer DEFAULT NULL, itemid citext DEFAULT NULL,
+        quantity integer DEFAULT NULL, itemplacedid citext DEFAULT NULL) RETURNS integer LANGUAGE sql AS $$
     INSERT INTO tblLostSales (CartID, ItemID, Quantity, ItemPlacedID)
         VALUES ($1, trim($2), coalesce($3, 0), coalesce(nullif(trim($4), ''), 'I'))
         RETURNING LostSaleID;
 $$;
 
 -- Writes the ERP's price of one piece to every line of the item in the cart; a set line (unit option 2)
--- gets the set's list price scaled by the same ratio as the piece's.
-CREATE FUNCTION spwccartupdatecartitempricefromerp(cartid integer DEFAULT NULL, itemid varchar DEFAULT NULL,
+-- of an item whose single and set prices differ costs SetQuantity pieces, as ShoppingCart.ReturnItemQuote
+-- prices it.
+CREATE FUNCTION spwccartupdatecartitempricefromerp(cartid integer DEFAULT NULL, itemid citext DEFAULT NULL,
         itemsingleunitprice numeric DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
     UPDATE tblCartItems i
-       SET Price = CASE WHEN i.UnitOption = 2 AND p.SinglePrice > 0
-                        THEN round($3 * coalesce(p.SetPrice, p.SinglePrice * p.SetQuantity) / p.SinglePrice, 2)
+       SET Price = CASE WHEN i.UnitOption = 2 AND p.SinglePrice <> coalesce(p.SetPrice, 0)
+                        THEN $3 * p.SetQuantity
                         ELSE $3 END
       FROM tblProducts p
      WHERE i.CartID = $1 AND i.ItemID = trim($2) AND p.ItemID = i.ItemID;
@@ -50,7 +51,7 @@ $$;
 
 -- The item and quantity to price, as the ERP's ReturnObvoRiaPricingCalcs reads them; no row for an
 -- unknown or inactive item.
-CREATE FUNCTION spwccartreturnitemquotecalcs(itemid varchar DEFAULT NULL, itemqty integer DEFAULT NULL,
+CREATE FUNCTION spwccartreturnitemquotecalcs(itemid citext DEFAULT NULL, itemqty integer DEFAULT NULL,
         unitoption integer DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "ItemQty" integer, "UnitOption" integer) LANGUAGE sql AS $$
     SELECT ItemID, greatest(coalesce($2, 1), 1), coalesce(nullif($3, 0), 1)
@@ -60,7 +61,7 @@ $$;
 -- The quote of an item: stock, description, unit price (itemprice when above 0, else the list price of
 -- the unit: a whole set for unit option 2), list price and both amounts for the quantity (at least 1).
 -- No row for an unknown or inactive item.
-CREATE FUNCTION spwccartreturnitemquote(itemid varchar DEFAULT NULL, itemprice numeric DEFAULT NULL,
+CREATE FUNCTION spwccartreturnitemquote(itemid citext DEFAULT NULL, itemprice numeric DEFAULT NULL,
         itemqty integer DEFAULT NULL, unitoption integer DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "ProdDesc" text, "StockSingle" integer, "StockSet" integer, "StockL" integer,
                "StockR" integer, "Price" numeric, "RetailPrice" numeric, "ExtendedAmount" numeric,

@@ -2,7 +2,7 @@
 -- one PostgreSQL function each. Parameters are used as $1, $2 ... inside (their names are also column names).
 
 -- The real page for a lower-cased /products/ or /catalogs/ address, or '' when there is none.
-CREATE FUNCTION spwconlinecatalogreturncustomurlpath(url varchar DEFAULT NULL) RETURNS text LANGUAGE sql AS $$
+CREATE FUNCTION spwconlinecatalogreturncustomurlpath(url citext DEFAULT NULL) RETURNS text LANGUAGE sql AS $$
     SELECT coalesce((SELECT RealPath FROM tblCustomURLs WHERE CustomURL = lower($1)), '');
 $$;
 
@@ -76,7 +76,7 @@ $$;
 -- The product page. Every table carries the active product's own ItemID (the page relates them on it);
 -- an unknown or inactive item gives no rows anywhere. AppID (a CatalogID) adds that application's
 -- specs and notes to the general ones. RetailPrice is the ERP's price, passed through.
-CREATE FUNCTION spwcproductsreturnproductdetailparent(itemidentifier varchar DEFAULT NULL, appid integer DEFAULT NULL,
+CREATE FUNCTION spwcproductsreturnproductdetailparent(itemidentifier citext DEFAULT NULL, appid integer DEFAULT NULL,
         retailprice numeric DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "ProdDesc" text, "ProductType" text, "SetQuantity" integer, "RetailPrice" numeric,
                "StockSingle" integer, "StockSet" integer, "StockL" integer, "StockR" integer) LANGUAGE sql AS $$
@@ -84,7 +84,7 @@ RETURNS TABLE ("ItemID" text, "ProdDesc" text, "ProductType" text, "SetQuantity"
     FROM tblProducts WHERE upper(ItemID) = upper(trim($1)) AND Status = 'A';
 $$;
 
-CREATE FUNCTION spwcproductsreturnproductdetailchild(itemidentifier varchar DEFAULT NULL, appid integer DEFAULT NULL)
+CREATE FUNCTION spwcproductsreturnproductdetailchild(itemidentifier citext DEFAULT NULL, appid integer DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "AttrName" text, "AttrValue" text) LANGUAGE sql AS $$
     SELECT p.ItemID, a.AttrName, a.AttrValue
     FROM tblProducts p JOIN tblProductAttributes a ON a.ItemID = p.ItemID
@@ -93,7 +93,7 @@ RETURNS TABLE ("ItemID" text, "AttrName" text, "AttrValue" text) LANGUAGE sql AS
 $$;
 
 -- The catalogs whose grids list the item as a linked part number.
-CREATE FUNCTION spwcproductsreturnproductapplications(itemidentifier varchar DEFAULT NULL)
+CREATE FUNCTION spwcproductsreturnproductapplications(itemidentifier citext DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "AppID" integer, "FormattedLink" text) LANGUAGE sql AS $$
     SELECT DISTINCT p.ItemID, c.CatalogID,
            '<a href=''' || c.CatalogURL || '''>' || c.TabText || ' - ' || c.PageTitle || '</a>'
@@ -106,7 +106,7 @@ RETURNS TABLE ("ItemID" text, "AppID" integer, "FormattedLink" text) LANGUAGE sq
     ORDER BY 3;
 $$;
 
-CREATE FUNCTION spwcproductsreturnproductnotes(itemidentifier varchar DEFAULT NULL, appid integer DEFAULT NULL)
+CREATE FUNCTION spwcproductsreturnproductnotes(itemidentifier citext DEFAULT NULL, appid integer DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "Note" text) LANGUAGE sql AS $$
     SELECT p.ItemID, n.Note
     FROM tblProducts p JOIN tblProductNotes n ON n.ItemID = p.ItemID
@@ -114,7 +114,7 @@ RETURNS TABLE ("ItemID" text, "Note" text) LANGUAGE sql AS $$
     ORDER BY n.AppID NULLS FIRST, n.Note;
 $$;
 
-CREATE FUNCTION spwcproductsreturnproductbomitems(itemidentifier varchar DEFAULT NULL)
+CREATE FUNCTION spwcproductsreturnproductbomitems(itemidentifier citext DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "BOMItemID" text, "Quantity" integer) LANGUAGE sql AS $$
     SELECT p.ItemID, b.BOMItemID, b.Quantity
     FROM tblProducts p JOIN tblProductBOMItems b ON b.ItemID = p.ItemID
@@ -123,7 +123,7 @@ RETURNS TABLE ("ItemID" text, "BOMItemID" text, "Quantity" integer) LANGUAGE sql
 $$;
 
 -- Active items related to the item. ModelYear and ModelID are accepted; related items are not kept per vehicle.
-CREATE FUNCTION spwcproductsreturnrelatedproductsparent(itemid varchar DEFAULT NULL, modelyear integer DEFAULT NULL,
+CREATE FUNCTION spwcproductsreturnrelatedproductsparent(itemid citext DEFAULT NULL, modelyear integer DEFAULT NULL,
         modelid integer DEFAULT NULL)
 RETURNS TABLE ("ItemID" text, "ProdDesc" text) LANGUAGE sql AS $$
     SELECT p.ItemID, p.ProdDesc

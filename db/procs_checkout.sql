@@ -6,23 +6,23 @@
 -- to 4, the step the order needs.
 
 -- A whole number from text as the pages and the ERP send it ('5', '0', '1.00'); 0 for anything else.
-CREATE FUNCTION integerfromtext(value varchar) RETURNS integer LANGUAGE sql IMMUTABLE AS $$
+CREATE FUNCTION integerfromtext(value citext) RETURNS integer LANGUAGE sql IMMUTABLE AS $$
     SELECT CASE WHEN trim($1) ~ '^-?[0-9]+(\.[0-9]+)?$' THEN round(trim($1)::numeric)::integer ELSE 0 END;
 $$;
 
 -- Saves the billing and shipping form (or an ERP address) into the cart and puts the cart at step 2.
 -- The state and the MAS/tax/upgrade values come as numbers from the form and as text from the ERP.
 CREATE FUNCTION spwccartupdatecartdetailsfromcheckout(cartid integer DEFAULT NULL, customerid integer DEFAULT NULL,
-        billerpaddrid integer DEFAULT NULL, billemail varchar DEFAULT NULL, billfirstname varchar DEFAULT NULL,
-        billlastname varchar DEFAULT NULL, billaddressline1 varchar DEFAULT NULL, billaddressline2 varchar DEFAULT NULL,
-        billcity varchar DEFAULT NULL, billcountryid integer DEFAULT NULL, billstateprovinceid varchar DEFAULT NULL,
-        billpostalcode varchar DEFAULT NULL, billcountyid integer DEFAULT NULL, billphone varchar DEFAULT NULL,
-        shiperpaddrid integer DEFAULT NULL, shipemail varchar DEFAULT NULL, shipfirstname varchar DEFAULT NULL,
-        shiplastname varchar DEFAULT NULL, shipaddressline1 varchar DEFAULT NULL, shipaddressline2 varchar DEFAULT NULL,
-        shipcity varchar DEFAULT NULL, shipcountryid integer DEFAULT NULL, shipstateprovinceid varchar DEFAULT NULL,
-        shippostalcode varchar DEFAULT NULL, shipcountyid integer DEFAULT NULL, shipphone varchar DEFAULT NULL,
-        mascreditlimitused varchar DEFAULT NULL, maspmttermskey varchar DEFAULT NULL, masshipmethkey varchar DEFAULT NULL,
-        taxexempt varchar DEFAULT NULL, ponumber varchar DEFAULT NULL, freeupgradeshipping varchar DEFAULT NULL)
+        billerpaddrid integer DEFAULT NULL, billemail citext DEFAULT NULL, billfirstname citext DEFAULT NULL,
+        billlastname citext DEFAULT NULL, billaddressline1 citext DEFAULT NULL, billaddressline2 citext DEFAULT NULL,
+        billcity citext DEFAULT NULL, billcountryid integer DEFAULT NULL, billstateprovinceid citext DEFAULT NULL,
+        billpostalcode citext DEFAULT NULL, billcountyid integer DEFAULT NULL, billphone citext DEFAULT NULL,
+        shiperpaddrid integer DEFAULT NULL, shipemail citext DEFAULT NULL, shipfirstname citext DEFAULT NULL,
+        shiplastname citext DEFAULT NULL, shipaddressline1 citext DEFAULT NULL, shipaddressline2 citext DEFAULT NULL,
+        shipcity citext DEFAULT NULL, shipcountryid integer DEFAULT NULL, shipstateprovinceid citext DEFAULT NULL,
+        shippostalcode citext DEFAULT NULL, shipcountyid integer DEFAULT NULL, shipphone citext DEFAULT NULL,
+        mascreditlimitused citext DEFAULT NULL, maspmttermskey citext DEFAULT NULL, masshipmethkey citext DEFAULT NULL,
+        taxexempt citext DEFAULT NULL, ponumber citext DEFAULT NULL, freeupgradeshipping citext DEFAULT NULL)
 RETURNS void LANGUAGE sql AS $$
     UPDATE tblCarts SET CustomerID = coalesce($2, CustomerID), CheckoutStepID = 2,
         BillERPAddrID = $3, BillEmail = $4, BillFirstName = $5, BillLastName = $6, BillAddressLine1 = $7,
@@ -79,9 +79,9 @@ $$;
 -- Makes the order from the cart (addresses, ship method, totals, lines) with its payment.
 -- RETURN: the new OrderID; 0 when the cart does not exist or has no lines.
 CREATE FUNCTION spwcorderinsertorder(cartid integer DEFAULT NULL, customerid integer DEFAULT NULL,
-        cctypeid integer DEFAULT NULL, ccname varchar DEFAULT NULL, ccnumber varchar DEFAULT NULL,
-        ccexpdate varchar DEFAULT NULL, cccscno varchar DEFAULT NULL, paymentmethodid integer DEFAULT NULL,
-        orderplacedid varchar DEFAULT NULL, comment varchar DEFAULT NULL) RETURNS integer LANGUAGE plpgsql AS $$
+        cctypeid integer DEFAULT NULL, ccname citext DEFAULT NULL, ccnumber citext DEFAULT NULL,
+        ccexpdate citext DEFAULT NULL, cccscno citext DEFAULT NULL, paymentmethodid integer DEFAULT NULL,
+        orderplacedid citext DEFAULT NULL, comment citext DEFAULT NULL) RETURNS integer LANGUAGE plpgsql AS $$
 #variable_conflict use_column
 DECLARE
     newID integer;

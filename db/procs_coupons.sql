@@ -11,10 +11,10 @@ FROM tblCoupons;
 
 -- Coupons by code (its start), name (any part), status, issue and expiry dates (whole days), and by the
 -- customer (user id, ERP customer id, e-mail) of an order that used them.
-CREATE FUNCTION spwcadmincouponsreturncouponsearch(couponid varchar DEFAULT NULL, couponname varchar DEFAULT NULL,
-        userid varchar DEFAULT NULL, erpcustid varchar DEFAULT NULL, email varchar DEFAULT NULL,
-        issuedfromdate varchar DEFAULT NULL, issuedtodate varchar DEFAULT NULL, expirefromdate varchar DEFAULT NULL,
-        expiretodate varchar DEFAULT NULL, couponstatusid varchar DEFAULT NULL)
+CREATE FUNCTION spwcadmincouponsreturncouponsearch(couponid citext DEFAULT NULL, couponname citext DEFAULT NULL,
+        userid citext DEFAULT NULL, erpcustid citext DEFAULT NULL, email citext DEFAULT NULL,
+        issuedfromdate citext DEFAULT NULL, issuedtodate citext DEFAULT NULL, expirefromdate citext DEFAULT NULL,
+        expiretodate citext DEFAULT NULL, couponstatusid citext DEFAULT NULL)
 RETURNS SETOF vwCoupons LANGUAGE sql AS $$
     SELECT c.* FROM vwCoupons c
     WHERE (coalesce(trim($1), '') = '' OR c."CouponID" ILIKE trim($1) || '%')
@@ -35,13 +35,13 @@ RETURNS SETOF vwCoupons LANGUAGE sql AS $$
 $$;
 
 -- One coupon (parent of the details), and the orders that used it (child, same code).
-CREATE FUNCTION spwcadmincouponsreturncoupondetails(couponid varchar DEFAULT NULL) RETURNS SETOF vwCoupons LANGUAGE sql AS $$
+CREATE FUNCTION spwcadmincouponsreturncoupondetails(couponid citext DEFAULT NULL) RETURNS SETOF vwCoupons LANGUAGE sql AS $$
     SELECT * FROM vwCoupons WHERE "CouponID" = $1;
 $$;
 
-CREATE FUNCTION spwcadmincouponsreturncouponorders(couponid varchar DEFAULT NULL)
-RETURNS TABLE ("CouponID" varchar, "OrderID" integer, "OrderDate" timestamp, "OrderStatusDesc" varchar,
-               "CustomerID" integer, "UserID" varchar, "BillEmail" varchar, "CouponTotal" numeric(19,4),
+CREATE FUNCTION spwcadmincouponsreturncouponorders(couponid citext DEFAULT NULL)
+RETURNS TABLE ("CouponID" citext, "OrderID" integer, "OrderDate" timestamp, "OrderStatusDesc" citext,
+               "CustomerID" integer, "UserID" citext, "BillEmail" citext, "CouponTotal" numeric(19,4),
                "GrandTotal" numeric(19,4)) LANGUAGE sql AS $$
     SELECT c.CouponID, o.OrderID, o.OrderDate, s.OrderStatusDesc, o.CustomerID, u.UserID, o.BillEmail,
            sum(i.Price * i.Quantity), o.GrandTotal
@@ -57,8 +57,8 @@ $$;
 
 -- Issues numcoupons coupons with the same name, description, dates and amount, each with its own new
 -- 8-character code, active (status 1).
-CREATE FUNCTION spwcadmincouponsinsertcoupons(couponname varchar DEFAULT NULL, description varchar DEFAULT NULL,
-        issuedate varchar DEFAULT NULL, expirationdate varchar DEFAULT NULL, couponamount numeric DEFAULT NULL,
+CREATE FUNCTION spwcadmincouponsinsertcoupons(couponname citext DEFAULT NULL, description citext DEFAULT NULL,
+        issuedate citext DEFAULT NULL, expirationdate citext DEFAULT NULL, couponamount numeric DEFAULT NULL,
         numcoupons integer DEFAULT NULL) RETURNS void LANGUAGE plpgsql AS $$
 DECLARE
     issued integer := 0;
@@ -74,15 +74,15 @@ BEGIN
     END LOOP;
 END $$;
 
-CREATE FUNCTION spwcadmincouponsdeletecoupons(couponid varchar DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
+CREATE FUNCTION spwcadmincouponsdeletecoupons(couponid citext DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
     DELETE FROM tblCoupons WHERE CouponID = $1;
 $$;
 
 -- Rewrites one coupon; values left out keep what it has. The status is the CouponStatusID as text
 -- (1 = active). numcoupons is accepted and not used: a coupon is one code.
-CREATE FUNCTION spwcadmincouponsupdatecoupons(couponid varchar DEFAULT NULL, couponname varchar DEFAULT NULL,
-        description varchar DEFAULT NULL, status varchar DEFAULT NULL, issuedate varchar DEFAULT NULL,
-        expirationdate varchar DEFAULT NULL, couponamount numeric DEFAULT NULL, numcoupons integer DEFAULT NULL)
+CREATE FUNCTION spwcadmincouponsupdatecoupons(couponid citext DEFAULT NULL, couponname citext DEFAULT NULL,
+        description citext DEFAULT NULL, status citext DEFAULT NULL, issuedate citext DEFAULT NULL,
+        expirationdate citext DEFAULT NULL, couponamount numeric DEFAULT NULL, numcoupons integer DEFAULT NULL)
 RETURNS void LANGUAGE sql AS $$
     UPDATE tblCoupons SET CouponName = coalesce($2, CouponName), Description = coalesce($3, Description),
         CouponStatusID = coalesce(nullif(trim($4), '')::integer, CouponStatusID),

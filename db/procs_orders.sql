@@ -40,9 +40,9 @@ LEFT JOIN tblShipMethods m ON m.ShipMethodID = o.ShipMethodID;
 
 -- Orders by id, PO number (its start), customer's user id, ERP customer id (the customer's or the
 -- order's), e-mail (bill, ship or account), order date from/to (whole days) and status; newest first.
-CREATE FUNCTION spwcorderreturnweborderssearch(orderid varchar DEFAULT NULL, ponumber varchar DEFAULT NULL,
-        userid varchar DEFAULT NULL, erpcustid varchar DEFAULT NULL, email varchar DEFAULT NULL,
-        fromdate varchar DEFAULT NULL, todate varchar DEFAULT NULL, orderstatusid varchar DEFAULT NULL)
+CREATE FUNCTION spwcorderreturnweborderssearch(orderid citext DEFAULT NULL, ponumber citext DEFAULT NULL,
+        userid citext DEFAULT NULL, erpcustid citext DEFAULT NULL, email citext DEFAULT NULL,
+        fromdate citext DEFAULT NULL, todate citext DEFAULT NULL, orderstatusid citext DEFAULT NULL)
 RETURNS SETOF vwWebOrders LANGUAGE sql AS $$
     SELECT v.* FROM vwWebOrders v
     WHERE (coalesce(trim($1), '') = '' OR v."OrderID"::text = trim($1))
@@ -68,7 +68,7 @@ CREATE FUNCTION spwcorderreturnpendingordersparent() RETURNS SETOF vwWebOrders L
 $$;
 
 CREATE FUNCTION spwcorderreturnpendingorderschild()
-RETURNS TABLE ("OrderItemID" integer, "OrderID" integer, "ItemID" varchar, "Quantity" integer, "UnitOption" integer,
+RETURNS TABLE ("OrderItemID" integer, "OrderID" integer, "ItemID" citext, "Quantity" integer, "UnitOption" integer,
                "Price" numeric(19,4), "ExtendedAmount" numeric(19,4)) LANGUAGE sql AS $$
     SELECT i.OrderItemID, i.OrderID, i.ItemID, i.Quantity, i.UnitOption, i.Price, i.Price * i.Quantity
     FROM tblOrderItems i JOIN tblOrders o ON o.OrderID = i.OrderID
@@ -83,7 +83,7 @@ $$;
 -- The ERP's answer for one order: status, tracking number and its own order and customer ids (values left
 -- out keep what the order has). The ship date is set when the order first becomes shipped (3).
 CREATE FUNCTION spwcorderupdateerporderinfo(orderid integer DEFAULT NULL, orderstatusid integer DEFAULT NULL,
-        shiptrackingnumber varchar DEFAULT NULL, erporderid varchar DEFAULT NULL, erpcustomerid varchar DEFAULT NULL)
+        shiptrackingnumber citext DEFAULT NULL, erporderid citext DEFAULT NULL, erpcustomerid citext DEFAULT NULL)
 RETURNS void LANGUAGE sql AS $$
     UPDATE tblOrders SET OrderStatusID = coalesce($2, OrderStatusID),
         ShipTrackingNumber = coalesce($3, ShipTrackingNumber), ERPOrderID = coalesce($4, ERPOrderID),
@@ -93,7 +93,7 @@ RETURNS void LANGUAGE sql AS $$
 $$;
 
 -- Marks the listed pending orders (ids separated by commas or any other non-digits) as taken by the ERP.
-CREATE FUNCTION spwcorderupdatependingweborders(orderlist varchar DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
+CREATE FUNCTION spwcorderupdatependingweborders(orderlist citext DEFAULT NULL) RETURNS void LANGUAGE sql AS $$
     UPDATE tblOrders SET ERPOrderID = ''
     WHERE OrderStatusID = 1 AND ERPOrderID IS NULL
       AND OrderID::text IN (SELECT regexp_split_to_table(coalesce($1, ''), '[^0-9]+'));

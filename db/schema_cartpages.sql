@@ -2,9 +2,9 @@
 
 -- A coupon code a customer enters on the cart page; it becomes a cart line of -CouponAmount.
 CREATE TABLE tblCoupons (
-    CouponID varchar(25) PRIMARY KEY,       -- the code the customer types
-    CouponName varchar(100) NOT NULL,
-    Description varchar(500),
+    CouponID citext PRIMARY KEY,       -- the code the customer types
+    CouponName citext NOT NULL,
+    Description citext,
     CouponStatusID integer NOT NULL DEFAULT 1, -- 1 = active
     IssueDate timestamp NOT NULL DEFAULT now(),
     ExpirationDate timestamp,               -- NULL = does not expire
@@ -15,7 +15,7 @@ CREATE TABLE tblCoupons (
 CREATE TABLE tblLostSales (
     LostSaleID serial PRIMARY KEY,
     CartID integer NOT NULL,
-    ItemID varchar(25) NOT NULL,
+    ItemID citext NOT NULL,
     Quantity integer NOT NULL,
     ItemPlacedID char(1) NOT NULL,          -- 'P' placed by staff (admin address), 'I' over the internet
     CreatedDate timestamp NOT NULL DEFAULT now()

@@ -3,7 +3,7 @@
 
 CREATE TABLE tblOrderStatus (
     OrderStatusID integer PRIMARY KEY,      -- 3 = Shipped (Orders.UpdateERPOrderInfo)
-    OrderStatusDesc varchar(50) NOT NULL    -- MyOrders tests the texts "Processing Order", "Shipped", "Canceled"
+    OrderStatusDesc citext NOT NULL    -- MyOrders tests the texts "Processing Order", "Shipped", "Canceled"
 );
 INSERT INTO tblOrderStatus (OrderStatusID, OrderStatusDesc) VALUES
     (1, 'Processing Order'), (2, 'Canceled'), (3, 'Shipped');
@@ -15,21 +15,21 @@ CREATE TABLE tblOrders (
     OrderDate timestamp NOT NULL DEFAULT now(),
     OrderStatusID integer NOT NULL DEFAULT 1 REFERENCES tblOrderStatus,
     OrderPlacedID char(1),                  -- 'P' phone (admin), 'I' internet
-    Comment varchar(500),
+    Comment citext,
     PaymentMethodID integer,                -- 1 credit card, 2 open account, 3 company check
     CCTypeID integer,                       -- 1 AMEX, 2 Discover, 3 MasterCard, 4 Diners, 5 Visa, 6 none
-    CCName varchar(100),
+    CCName citext,
     CCNumber text,                          -- RSA ciphertext, Base64
-    CCExpDate varchar(5),                   -- MM/YY
-    CCCSCNo varchar(10),
-    BillERPAddrID integer, BillEmail varchar(100), BillFirstName varchar(50), BillLastName varchar(50),
-    BillAddressLine1 varchar(100), BillAddressLine2 varchar(200), BillCity varchar(50),
-    BillStateProvinceID integer, BillPostalCode varchar(20), BillCountryID integer, BillCountyID integer,
-    BillPhone varchar(30),
-    ShipERPAddrID integer, ShipEmail varchar(100), ShipFirstName varchar(50), ShipLastName varchar(50),
-    ShipAddressLine1 varchar(100), ShipAddressLine2 varchar(200), ShipCity varchar(50),
-    ShipStateProvinceID integer, ShipPostalCode varchar(20), ShipCountryID integer, ShipCountyID integer,
-    ShipPhone varchar(30),
+    CCExpDate citext,                   -- MM/YY
+    CCCSCNo citext,
+    BillERPAddrID integer, BillEmail citext, BillFirstName citext, BillLastName citext,
+    BillAddressLine1 citext, BillAddressLine2 citext, BillCity citext,
+    BillStateProvinceID integer, BillPostalCode citext, BillCountryID integer, BillCountyID integer,
+    BillPhone citext,
+    ShipERPAddrID integer, ShipEmail citext, ShipFirstName citext, ShipLastName citext,
+    ShipAddressLine1 citext, ShipAddressLine2 citext, ShipCity citext,
+    ShipStateProvinceID integer, ShipPostalCode citext, ShipCountryID integer, ShipCountyID integer,
+    ShipPhone citext,
     ShipMethodID integer,
     ShipComplete integer NOT NULL DEFAULT 0,
     MASCreditLimitUsed integer NOT NULL DEFAULT 0,
@@ -37,7 +37,7 @@ CREATE TABLE tblOrders (
     MASShipMethKey integer NOT NULL DEFAULT 0,
     TaxExempt integer NOT NULL DEFAULT 0,
     FreeUpgradeShipping integer NOT NULL DEFAULT 0,
-    PONumber varchar(50),
+    PONumber citext,
     SubTotal numeric(19,4) NOT NULL DEFAULT 0,
     Discount numeric(19,4) NOT NULL DEFAULT 0,
     ShipCost numeric(19,4) NOT NULL DEFAULT 0,
@@ -46,16 +46,16 @@ CREATE TABLE tblOrders (
     PSTTaxAmount numeric(19,4) NOT NULL DEFAULT 0,
     HSTTaxAmount numeric(19,4) NOT NULL DEFAULT 0,
     GrandTotal numeric(19,4) NOT NULL DEFAULT 0,
-    ShipTrackingNumber varchar(50) NOT NULL DEFAULT '',  -- "1Z..." UPS, all digits FedEx
+    ShipTrackingNumber citext NOT NULL DEFAULT '',  -- "1Z..." UPS, all digits FedEx
     ShipDate timestamp,
-    ERPOrderID varchar(20),                 -- set when the ERP has taken the order
-    ERPCustomerID varchar(20)
+    ERPOrderID citext,                 -- set when the ERP has taken the order
+    ERPCustomerID citext
 );
 
 CREATE TABLE tblOrderItems (
     OrderItemID serial PRIMARY KEY,
     OrderID integer NOT NULL REFERENCES tblOrders ON DELETE CASCADE,
-    ItemID varchar(25) NOT NULL,
+    ItemID citext NOT NULL,
     Quantity integer NOT NULL,
     UnitOption integer NOT NULL DEFAULT 1,  -- as tblCartItems: 1 single, 2 set, 3 left, 4 right
     Price numeric(19,4) NOT NULL            -- price of one unit, as in the cart

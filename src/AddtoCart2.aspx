@@ -25,7 +25,7 @@ function suggestItems(box) {
 <form id="Buy" runat="server">
 <asp:TextBox ID="ItemIDText" runat="server" list="ItemIDList" autocomplete="off" onkeyup="suggestItems(this)" />
 <datalist id="ItemIDList"></datalist>
-<asp:ImageButton ID="btnSearch" runat="server" AlternateText="Add To Cart" PostBackUrl="~/AddToCart.aspx" />
+<asp:ImageButton ID="btnSearch" runat="server" ImageUrl="/Images/addtocart.gif" AlternateText="Add To Cart" PostBackUrl="~/AddToCart.aspx" />
 </form>
 </body>
 </html>

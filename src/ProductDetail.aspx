@@ -28,22 +28,22 @@ Quantity: <input type="text" name="QuantityText" value="1" size="3" />
 <asp:PlaceHolder ID="AttributeTabs" runat="server" Visible="false">
 <h2>Specifications</h2>
 <table>
-<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).CreateChildView("NestedData") %>'>
-<ItemTemplate><tr><td><%# Eval("AttrName") %></td><td><%# Eval("AttrValue") %></td></tr></ItemTemplate>
+<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).Row.GetChildRows("NestedData") %>'>
+<ItemTemplate><tr><td><%# Container.DataItem("AttrName") %></td><td><%# Container.DataItem("AttrValue") %></td></tr></ItemTemplate>
 </asp:Repeater>
 </table>
 <h2>Applications</h2>
-<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).CreateChildView("ApplicationData") %>'>
-<ItemTemplate><div><%# Eval("FormattedLink") %></div></ItemTemplate>
+<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).Row.GetChildRows("ApplicationData") %>'>
+<ItemTemplate><div><%# Container.DataItem("FormattedLink") %></div></ItemTemplate>
 </asp:Repeater>
 <h2>Notes</h2>
-<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).CreateChildView("ImptNotesData") %>'>
-<ItemTemplate><div><%# Eval("Note") %></div></ItemTemplate>
+<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).Row.GetChildRows("ImptNotesData") %>'>
+<ItemTemplate><div><%# Container.DataItem("Note") %></div></ItemTemplate>
 </asp:Repeater>
 <h2>Contents</h2>
 <table>
-<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).CreateChildView("BOMItemData") %>'>
-<ItemTemplate><tr><td><%# Eval("Quantity") %></td><td><%# Eval("BOMItemID") %></td></tr></ItemTemplate>
+<asp:Repeater runat="server" DataSource='<%# CType(Container.DataItem, DataRowView).Row.GetChildRows("BOMItemData") %>'>
+<ItemTemplate><tr><td><%# Container.DataItem("Quantity") %></td><td><%# Container.DataItem("BOMItemID") %></td></tr></ItemTemplate>
 </asp:Repeater>
 </table>
 </asp:PlaceHolder>

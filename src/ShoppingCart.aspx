@@ -55,8 +55,8 @@
 <asp:TemplateColumn Visible="False" />
 </Columns>
 </asp:DataGrid>
-<asp:ImageButton ID="UpdateBtn" runat="server" AlternateText="Update" />
-<asp:ImageButton ID="CheckoutBtn" runat="server" AlternateText="Checkout" />
+<asp:ImageButton ID="UpdateBtn" runat="server" ImageUrl="/Images/update.gif" AlternateText="Update" />
+<asp:ImageButton ID="CheckoutBtn" runat="server" ImageUrl="/Images/checkout.gif" AlternateText="Checkout" />
 </asp:Panel>
 <asp:TextBox ID="CheckoutCode" runat="server" style="display:none" />
 <asp:TextBox ID="txtBulkAddToCart" runat="server" Visible="False" />
@@ -72,7 +72,7 @@ Part Number <input type="text" name="ItemIDText" />
 Quantity <input type="text" name="QuantityText" size="4" />
 <input type="hidden" name="UnitOption" value="<%= Server.HtmlEncode(Request.QueryString("QuoteUnitOption")) %>" />
 <input type="submit" value="Add To Cart" />
-<input type="image" name="bQuote" alt="Quote" />
+<input type="image" name="bQuote" src="/Images/quote.gif" alt="Quote" />
 </form>
 <div id="divQuoteScript" runat="server"></div>
 </asp:Panel>

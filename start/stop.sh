@@ -7,7 +7,5 @@ for file in /tmp/zenmevo/*.pid; do
     for i in $(seq 50); do kill -0 $pid 2>/dev/null || break; sleep 0.2; done
     rm -f $file
 done
-# Servers left by an earlier start whose pid files were overwritten.
-pkill -f 'fastcgi-mono-server4.exe /applications=|stubs/SqlServer/bin/|stubs/MAS500/bin/MAS500.exe' && sleep 1
 if pg_lsclusters -h 2>/dev/null | grep -q '^15 *main .* online'; then pg_ctlcluster 15 main stop; fi
 exit 0

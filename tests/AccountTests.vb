@@ -142,7 +142,7 @@ Public Class AccountTests
     <InlineData("txtPassword|abc|txtConfirmPW|abc", "Passwords Must Be At Least 5 Characters Long.")>
     <InlineData("txtUserID|RETAIL", "The UserID You Picked Already Exists, Please Try Another.")>
     <InlineData("txtBillEmail|Rita@Racer.example", "An Account With This Email Address Already Exists<br> Use the Recover Password Feature To Obtain Login Information.")>
-    <InlineData("txtERPCustID|C1001", "That ERPCustID already exists in this company, Please Try Another.")>
+    <InlineData("txtERPCustID|c1001", "That ERPCustID already exists in this company, Please Try Another.")>
     Public Sub NewAccountRefusesWithItsMessage(changes As String, expected As String)
         Dim userID = NewUserID()
         Dim site As New Site
@@ -162,8 +162,8 @@ Public Class AccountTests
         site.PostBack(Form("txtERPCustID", "", "btnImportERP", "Import", "ddlBillCountryID", "1", "cmbBillStateProvince", "0", "ddlCompanyID", "1"))
         Assert.Equal("You Must Enter The ERP CustomerID.", Message(site))
         site.Html = page
-        site.PostBack(Form("txtERPCustID", "C1001", "btnImportERP", "Import", "ddlBillCountryID", "1", "cmbBillStateProvince", "0", "ddlCompanyID", "1"))
-        Assert.Equal({"Northwind", "Auto Supply", "1200 Harbor Road", "Minneapolis", "55401", "612-555-0100", "C1001"},
+        site.PostBack(Form("txtERPCustID", "c1001", "btnImportERP", "Import", "ddlBillCountryID", "1", "cmbBillStateProvince", "0", "ddlCompanyID", "1"))
+        Assert.Equal({"Northwind", "Auto Supply", "1200 Harbor Road", "Minneapolis", "55401", "612-555-0100", "c1001"},
                      {"txtBillFirstName", "txtBillLastName", "txtBillAddr1", "txtBillCity", "txtBillPostalCode", "txtBillPhone", "txtUserID"}.Select(Function(id) Value(site, id)).ToArray())
         Assert.Contains("<option selected=""selected"" value=""23"">Minnesota</option>", site.Html)
     End Sub
@@ -189,6 +189,9 @@ Public Class AccountTests
         Assert.Equal(firstName, Value(site, "txtBillFirstName"))
         Assert.Equal(locked, Input(site, "txtBillFirstName").Contains("disabled"))
         Assert.Equal(locked, Input(site, "chkApprovedDealer").Contains("checked"))
+        For Each list In {"ddlBillCountryID", "cmbBillStateProvince"}
+            Assert.Equal(locked, Regex.Match(site.Html, "<select[^>]*id=""ctl00_ContentPlaceHolder_" & list & """[^>]*>").Value.Contains("disabled"))
+        Next
     End Sub
 
     Private Shared Function DetailsForm(userID As String, ParamArray changes() As String) As Dictionary(Of String, String)
@@ -416,7 +419,7 @@ Public Class AccountTests
                           "  window.opener.aspnetForm.ctl00$ContentPlaceHolder$password.value = ", site.Html)
         Assert.Contains("window.close();</script>", site.Html)
         site.GetPage("/SecureSSL/SignIn.aspx")
-        Assert.Contains("<form method=""post"" action=""SignIn.aspx"" id=""aspnetForm"">", site.Html)
+        Assert.Contains("<form name=""aspnetForm"" method=""post"" action=""SignIn.aspx"" id=""aspnetForm"">", site.Html)
         Assert.Contains("name=""ctl00$ContentPlaceHolder$password"" id=""ctl00_ContentPlaceHolder_password""", site.Html)
         Assert.Contains("id=""ctl00_ContentPlaceHolder_userid""", site.Html)
     End Sub

@@ -132,7 +132,7 @@ Public Class CartTests
     <Fact>
     Public Sub QuickAddSuggestsActivePartNumbersAndAddsTheChosenOne()
         Dim site = Visitor()
-        Dim json = site.Send("/AddtoCart2.aspx/GetItems", "application/json; charset=utf-8", "{""prefix"":""P""}")
+        Dim json = site.Send("/AddtoCart2.aspx/GetItems", "application/json; charset=utf-8", "{""prefix"":""p""}")
         Assert.Contains("""PS-4030""", json)
         Assert.DoesNotContain("PK-3800", json)
 
@@ -190,6 +190,12 @@ Public Class CartTests
         Assert.Matches("DashRedLight.gif"" />\s*<div id=""[^""]*""><Font color='Red''>Date Expected : [^<]*</font></div>\s*</td><td>\s*<span id=""[^""]*ItemID"">WP-0927<", html)
         Assert.Contains("Item Total:", html)
         Assert.Contains("$68.40", html)   ' 2 x 24.95 + 18.50
+        Assert.DoesNotContain("src=""""", html)
+        For Each image In Text.RegularExpressions.Regex.Matches(html, "src=""(/[^""]+)""").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value)
+            Dim fetched As New Site
+            fetched.GetPage(image)
+            Assert.Equal({"200", Site.Root & image}, {CStr(fetched.Status), fetched.Url})
+        Next
     End Sub
 
     <Fact>
@@ -214,6 +220,7 @@ Public Class CartTests
     Public Sub ADealersLinesAreRepricedByMAS500AndUnpricedLinesRemoved()
         Dim site = SignedIn("dealer", "dealer123")
         AddItem(site, "GK-4000", 2)
+        AddItem(site, "PS-4030", 1, 2)
         ' The ERP has no price: AddToCart says so, but the line is in the cart until the cart is shown.
         Assert.Contains("Product+Not+Found.", site.Post("/AddToCart.aspx", New Dictionary(Of String, String) From {{"ItemIDText", NotPriced}}))
         Dim cartID = CartTests.CartID(site)
@@ -223,6 +230,7 @@ Public Class CartTests
         Assert.Null(Line(cartID, NotPriced))
         Assert.DoesNotContain(">" & NotPriced & "<", html)
         Assert.Equal(17.46D, CDec(Line(cartID, "GK-4000")("Price")))   ' 24.95 less 30 %
+        Assert.Equal(498.4D, CDec(Line(cartID, "PS-4030")("Price")))   ' a set of 8 at 62.30, as the quote prices it
         Assert.Matches("\$17\.46<div style='COLOR: red; TEXT-DECORATION: line-through'>\$24\.95", html)
         Assert.Equal(200101, New Customers().ReturnCustomerDetails(2).MASCustomerKey)   ' looked up once, kept
     End Sub

@@ -17,6 +17,12 @@ Public Class CatalogTests
         Return all
     End Function
 
+    ' The names of the fields of the home page's plain form that posts to action.
+    Private Shared Function HomeForm(site As Site, action As String) As String()
+        Dim form = Regex.Match(site.GetPage("/Default.aspx"), "<form action=""" & action & """ method=""post"">(.*?)</form>", RegexOptions.Singleline).Groups(1).Value
+        Return Regex.Matches(form, "name=""(\w+)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray()
+    End Function
+
     Private Shared Function Title(html As String) As String
         Return Regex.Match(html, "<title>\s*(.*?)\s*</title>", RegexOptions.Singleline).Groups(1).Value
     End Function
@@ -155,6 +161,7 @@ Public Class CatalogTests
     <Fact>
     Public Sub PostedRingSearchOpensPrefilledWithResults()
         Dim site As New Site
+        Assert.Equal({"BoreSize", "RingType", "Unit"}, HomeForm(site, "/Search.aspx"))
         Dim html = site.Post("/Search.aspx", Fields("BoreSize", "4.03", "RingType", "57", "Unit", "2"))
         Assert.Contains("value=""4.03"" name=""ctl00$ContentPlaceHolder$txtRingSetBoreSize""", html)
         Assert.Contains("<option selected=""selected"" value=""57"">Second</option>", html)
@@ -208,7 +215,9 @@ Public Class CatalogTests
     ' Job 9
     <Fact>
     Public Sub PostedPinSearchOpensPrefilledWithPinsAndClips()
-        Dim html = New Site().Post("/WristPinSearch.aspx", Fields("PinDiameter", "0.927", "Unit", "1"))
+        Dim site As New Site
+        Assert.Equal({"PinDiameter", "Unit"}, HomeForm(site, "/WristPinSearch.aspx"))
+        Dim html = site.Post("/WristPinSearch.aspx", Fields("PinDiameter", "0.927", "Unit", "1"))
         Assert.Contains("value=""0.927"" name=""ctl00$ContentPlaceHolder$txtPinDiameter""", html)
         Assert.Matches("id=""ctl00_ContentPlaceHolder_radPinDiaUnitIn""[^>]*checked", html)
         Assert.Equal("Piston pins matching your criteria are shown below.<br>", Label(html, "lblError"))
@@ -258,7 +267,7 @@ Public Class CatalogTests
     ' The product page's branches: unit choice, placeholder rows, contents, application specs and notes,
     ' and the invalid-product panel for unknown or inactive items.
     <Theory>
-    <InlineData("ItemID=RA-1550L", "<option value=""3"">Left</option><option value=""4"">Right</option>|<td>There are no specifications entered for this item.</td>|<div>There are no applications for this item.</div>", True, False)>
+    <InlineData("ItemID=ra-1550l", "<option value=""3"">Left</option><option value=""4"">Right</option>|<td>There are no specifications entered for this item.</td>|<div>There are no applications for this item.</div>", True, False)>
     <InlineData("ItemID=PK-4030", "<tr><td>16</td><td>CL-0927</td></tr><tr><td>8</td><td>PS-4030</td></tr>|<a href='/Products/PS-4030.aspx'>PS-4030</a>", False, True)>
     <InlineData("ItemID=PS-4030&AppID=1", "<td>Compression Ratio</td><td>10.5:1</td>|<div>Use with 64 cc cylinder heads.</div>", True, True)>
     <InlineData("ItemID=GK-4000", "<td>Compressed Thickness</td><td>0.040 in</td>|<div><a href='/catalogs/chevrolet-350.aspx'>Pistons - Chevrolet 350</a></div>", False, False)>

@@ -131,6 +131,8 @@ Public Class CheckoutTests
         Dim order = OrderID(site)
         Assert.Contains("Thank you for shopping", site.Html)
         Assert.Contains("2 Each", site.Html)
+        ' The analytics stand-in is loaded and pageTracker set up before the receipt's tracking calls.
+        Assert.Matches("(?s)src=""/ga.js"".*var pageTracker = _gat._getTracker\(.*pageTracker._addTrans\(""" & order & """", site.Html)
         Dim details = New Orders().ReturnOrderDetails(order)
         Assert.Equal(3, details.CustomerID)
         Assert.Equal("Credit Card", details.PaymentMethodDesc)
@@ -156,6 +158,7 @@ Public Class CheckoutTests
         Dim site = AtBilling("dealer", "2 PS-4030")
         Assert.Contains(P & "txtPONumber", site.Html)
         Assert.False(Form(site.Html).ContainsKey(P & "txtBillAddr1"))   ' locked
+        Assert.False(Form(site.Html).ContainsKey(P & "ddlBillCountryID") Or Form(site.Html).ContainsKey(P & "cmbBillStateProvince"))
         Assert.Contains("Enter Drop Ship Address ($10.00)", Options(site, "ddlShipFavAddr"))
 
         Pick(site, "ddlShipFavAddr", "1")

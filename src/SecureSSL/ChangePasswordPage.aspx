@@ -11,6 +11,6 @@
 <tr><td><b>Confirm Password:</b></td><td><asp:TextBox ID="txtConfirmPW" runat="server" TextMode="Password" />
 <asp:RequiredFieldValidator ID="rfvConfirmPW" runat="server" ControlToValidate="txtConfirmPW" Text="*" /></td></tr>
 </table>
-<asp:ImageButton ID="btnSavePassword" runat="server" AlternateText="Save Password" />
+<asp:ImageButton ID="btnSavePassword" runat="server" ImageUrl="/Images/save.gif" AlternateText="Save Password" />
 </form>
 </asp:Content>

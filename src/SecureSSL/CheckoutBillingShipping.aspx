@@ -55,7 +55,7 @@ PO Number: <asp:TextBox ID="txtPONumber" runat="server" MaxLength="50" />
 <tr><td><b>Phone:</b></td><td><asp:TextBox ID="txtShipPhone" runat="server" />
 <asp:RequiredFieldValidator ID="rfvShipPhone" runat="server" ControlToValidate="txtShipPhone" Text="*" /></td></tr>
 </table>
-<asp:ImageButton ID="btnContinueCheckout" runat="server" AlternateText="Continue Checkout" />
+<asp:ImageButton ID="btnContinueCheckout" runat="server" ImageUrl="/Images/continue.gif" AlternateText="Continue Checkout" />
 <asp:TextBox ID="CheckoutCode" runat="server" style="display:none" />
 <asp:TextBox ID="DealerCheckout" runat="server" style="display:none" />
 <asp:TextBox ID="MASCustID" runat="server" style="display:none" />

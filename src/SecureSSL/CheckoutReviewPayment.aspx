@@ -84,7 +84,7 @@
 </table>
 <asp:DropDownList ID="ddlSalesPerson" runat="server" Visible="false" />
 <p>Comment:<br /><asp:TextBox ID="txtComment" runat="server" TextMode="MultiLine" Rows="4" Columns="60" /></p>
-<asp:ImageButton ID="btnContinueCheckout" runat="server" AlternateText="Place Order" />
+<asp:ImageButton ID="btnContinueCheckout" runat="server" ImageUrl="/Images/placeorder.gif" AlternateText="Place Order" />
 <asp:TextBox ID="CheckoutCode" runat="server" style="display:none" />
 <asp:TextBox ID="DealerCheckout" runat="server" style="display:none" />
 <asp:TextBox ID="MASCustID" runat="server" style="display:none" />

@@ -20,7 +20,7 @@
 </p>
 <p>Estimated Ship Date: <asp:Label ID="lblEstShipDate" runat="server" /></p>
 <asp:DataGrid ID="MyList" runat="server" Visible="false" />
-<asp:ImageButton ID="btnContinueCheckout" runat="server" AlternateText="Continue Checkout" />
+<asp:ImageButton ID="btnContinueCheckout" runat="server" ImageUrl="/Images/continue.gif" AlternateText="Continue Checkout" />
 <asp:TextBox ID="CheckoutCode" runat="server" style="display:none" />
 </form>
 </asp:Content>

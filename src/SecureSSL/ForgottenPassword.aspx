@@ -5,6 +5,6 @@
 <asp:Label ID="MyError" runat="server" EnableViewState="false" />
 <p><b>Email Address:</b> <asp:TextBox ID="txtEmail" runat="server" />
 <asp:RequiredFieldValidator ID="txtEmailValidator" runat="server" ControlToValidate="txtEmail" Text="*" /></p>
-<asp:ImageButton ID="btnEmailPW" runat="server" AlternateText="Send Password" />
+<asp:ImageButton ID="btnEmailPW" runat="server" ImageUrl="/Images/sendpassword.gif" AlternateText="Send Password" />
 </form>
 </asp:Content>

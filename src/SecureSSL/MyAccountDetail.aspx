@@ -30,6 +30,6 @@
 <tr><td>Approved Dealer:</td><td><asp:CheckBox ID="chkApprovedDealer" runat="server" /></td></tr>
 </asp:PlaceHolder>
 </table>
-<asp:ImageButton ID="btnSaveDetails" runat="server" AlternateText="Save" />
+<asp:ImageButton ID="btnSaveDetails" runat="server" ImageUrl="/Images/save.gif" AlternateText="Save" />
 </form>
 </asp:Content>

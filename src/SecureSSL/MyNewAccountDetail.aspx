@@ -36,6 +36,6 @@
 <tr><td><asp:Label ID="lblApprovedDealer" runat="server" Text="Approved Dealer:" /></td><td><asp:CheckBox ID="chkApprovedDealer" runat="server" /></td></tr>
 </asp:PlaceHolder>
 </table>
-<asp:ImageButton ID="btnCreateAccount" runat="server" AlternateText="Create Account" />
+<asp:ImageButton ID="btnCreateAccount" runat="server" ImageUrl="/Images/createaccount.gif" AlternateText="Create Account" />
 </form>
 </asp:Content>

@@ -134,7 +134,7 @@ Public Class PMIWS
             Dim billAddress As DataRow = FindRow(data.Tables("Address"), "AddrKey", CStr(billAddrKey))
             Dim shipAddress As DataRow = FindRow(data.Tables("Address"), "AddrKey", CStr(shipAddrKey))
             ' Only addresses of this customer; otherwise the ERP has no such customer record.
-            If billAddress IsNot Nothing AndAlso shipAddress IsNot Nothing AndAlso CStr(billAddress("CustID")) = custID AndAlso CStr(shipAddress("CustID")) = custID Then
+            If billAddress IsNot Nothing AndAlso shipAddress IsNot Nothing AndAlso CStr(billAddress("CustID")) = CStr(customer("CustID")) AndAlso CStr(shipAddress("CustID")) = CStr(customer("CustID")) Then
                 Dim row As DataRow = info.NewRow()
                 For Each name As String In customerColumns
                     row(name) = customer(name)
