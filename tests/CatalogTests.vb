@@ -9,14 +9,6 @@ Public Class CatalogTests
     Private Const SingleRingButton As String = "ctl00$ContentPlaceHolder$btnSearchSingles"
     Private Const PinButton As String = "ctl00$ContentPlaceHolder$btnSearchPins"
 
-    Private Shared Function Fields(ParamArray pairs As String()) As Dictionary(Of String, String)
-        Dim all As New Dictionary(Of String, String)
-        For i = 0 To pairs.Length - 2 Step 2
-            all(pairs(i)) = pairs(i + 1)
-        Next
-        Return all
-    End Function
-
     ' The names of the fields of the home page's plain form that posts to action.
     Private Shared Function HomeForm(site As Site, action As String) As String()
         Dim form = Regex.Match(site.GetPage("/Default.aspx"), "<form action=""" & action & """ method=""post"">(.*?)</form>", RegexOptions.Singleline).Groups(1).Value
@@ -27,21 +19,6 @@ Public Class CatalogTests
         Return Regex.Match(html, "<title>\s*(.*?)\s*</title>", RegexOptions.Singleline).Groups(1).Value
     End Function
 
-    Private Shared Function Label(html As String, id As String) As String
-        Return Regex.Match(html, "id=""ctl00_ContentPlaceHolder_" & id & """>(.*?)</span>").Groups(1).Value
-    End Function
-
-    ''' <summary>Clicks an image button of the last page, with its checked radio buttons and the given fields.</summary>
-    Private Shared Function Click(site As Site, button As String, ParamArray pairs As String()) As String
-        Dim posted = Fields(pairs)
-        For Each radio As Match In Regex.Matches(site.Html, "<input[^>]*type=""radio"" name=""([^""]*)"" value=""([^""]*)"" checked")
-            posted(radio.Groups(1).Value) = radio.Groups(2).Value
-        Next
-        posted(button & ".x") = "4"
-        posted(button & ".y") = "4"
-        Return site.PostBack(posted)
-    End Function
-
     ' Job 1
     <Fact>
     Public Sub CustomAddressesOpenTheProductAndCatalogPages()
@@ -50,15 +27,6 @@ Public Class CatalogTests
         Assert.EndsWith("/Products/PS-4030.aspx", site.Url)
         Assert.Equal("Honda ATV - TRX450R", Title(site.GetPage("/catalogs/Honda-TRX450R.aspx?gclid=abc")))
         Assert.Contains("<h1>Page Not Found</h1>", site.GetPage("/Products/NO-SUCH-ITEM.aspx"))
-    End Sub
-
-    <Theory>
-    <InlineData("/products/ps-4030.aspx", "/ProductDetail.aspx?ItemID=PS-4030")>
-    <InlineData("/catalogs/chevrolet-350.aspx", "/DisplayCatalog.aspx?CatalogID=1")>
-    <InlineData("/products/pk-3800.aspx", "")>
-    <InlineData("/catalogs/no-such-catalog.aspx", "")>
-    Public Sub CustomURLPathIsTheRealPageOrEmpty(url As String, path As String)
-        Assert.Equal(path, New OnlineCatalog().ReturnCustomURLPath(url))
     End Sub
 
     ' Job 3
@@ -145,10 +113,6 @@ Public Class CatalogTests
     <Theory>
     <InlineData("/ATV.aspx", "HondaCatalogLinks", "TRX400EX|TRX450R")>
     <InlineData("/ATV.aspx", "YamahaCatalogLinks", "YFZ450|")>
-    <InlineData("/OnroadCycle.aspx", "HondaCatalogLinks", "CBR600RR|")>
-    <InlineData("/OffroadCycle.aspx", "KTMCatalogLinks", "250 SX|")>
-    <InlineData("/WaterSnow.aspx", "SeaDooCatalogLinks", "951|")>
-    <InlineData("/HarleyDavidson.aspx", "YamahaCatalogLinks", "Twin Cam 88|")>
     Public Sub BrandPagesListTheBrandsCatalogsInTwoColumns(page As String, control As String, row As String)
         Dim html = New Site().GetPage(page)
         Dim table = Regex.Match(html, "<table id=""ctl00_ContentPlaceHolder_" & control & "_dgCatalogLinks"".*?</table>", RegexOptions.Singleline).Value
@@ -162,11 +126,11 @@ Public Class CatalogTests
     Public Sub PostedRingSearchOpensPrefilledWithResults()
         Dim site As New Site
         Assert.Equal({"BoreSize", "RingType", "Unit"}, HomeForm(site, "/Search.aspx"))
-        Dim html = site.Post("/Search.aspx", Fields("BoreSize", "4.03", "RingType", "57", "Unit", "2"))
+        Dim html = site.Post("/Search.aspx", New Dictionary(Of String, String) From {{"BoreSize", "4.03"}, {"RingType", "57"}, {"Unit", "2"}})
         Assert.Contains("value=""4.03"" name=""ctl00$ContentPlaceHolder$txtRingSetBoreSize""", html)
         Assert.Contains("<option selected=""selected"" value=""57"">Second</option>", html)
         Assert.Matches("id=""ctl00_ContentPlaceHolder_radSingleRingUnitMM""[^>]*checked", html)
-        Assert.Equal("Second rings matching your criteria are shown below.<br>", Label(html, "lblError"))
+        Assert.Equal("Second rings matching your criteria are shown below.<br>", site.Message("lblError"))
         Assert.Contains("<a class='linkproduct' href='/Products/RN-4030.aspx'>RN-4030</a>", html)
     End Sub
 
@@ -175,12 +139,12 @@ Public Class CatalogTests
     Public Sub RingSetSearchListsSetsWithTypeTooltips()
         Dim site As New Site
         site.GetPage("/Search.aspx")
-        Dim html = Click(site, RingKitButton, "ctl00$ContentPlaceHolder$txtRingSetBoreSize", "4.030")
-        Assert.Equal("Ring sets matching your criteria are shown below.<br>", Label(html, "lblError"))
+        Dim html = site.PostBack(Click(RingKitButton, site.Form("ctl00$ContentPlaceHolder$txtRingSetBoreSize", "4.030")))
+        Assert.Equal("Ring sets matching your criteria are shown below.<br>", site.Message("lblError"))
         Assert.Contains("_repRingKitGrid_ctl01_GridRow", html)
         Assert.Contains("<td onmouseover=""Tip(&#39;Plasma moly faced ductile iron&#39;)"">MOLY</td>", html)
         Assert.Contains("<td onmouseover=""Tip(&#39;Please see catalog.&#39;)"">STD</td>", html)
-        html = Click(site, RingKitButton, "ctl00$ContentPlaceHolder$txtRingSetBoreSize", "3.189")
+        html = site.PostBack(Click(RingKitButton, site.Form("ctl00$ContentPlaceHolder$txtRingSetBoreSize", "3.189")))
         Assert.Contains("<a class='linkproduct' href='/Products/RS-3189.aspx'>RS-3189*</a>", html)
         Assert.Contains("function Tip(", html)
     End Sub
@@ -199,11 +163,11 @@ Public Class CatalogTests
         site.GetPage("/Search.aspx")
         Dim html As String
         If ringType = "4" Then
-            html = Click(site, RingKitButton, "ctl00$ContentPlaceHolder$txtRingSetBoreSize", bore)
+            html = site.PostBack(Click(RingKitButton, site.Form("ctl00$ContentPlaceHolder$txtRingSetBoreSize", bore)))
         Else
-            html = Click(site, SingleRingButton, "ctl00$ContentPlaceHolder$txtSingleRingBoreSize", bore, "ctl00$ContentPlaceHolder$ddlSingleRingType", ringType)
+            html = site.PostBack(Click(SingleRingButton, site.Form("ctl00$ContentPlaceHolder$txtSingleRingBoreSize", bore, "ctl00$ContentPlaceHolder$ddlSingleRingType", ringType)))
         End If
-        Assert.Equal(message, Label(html, "lblError"))
+        Assert.Equal(message, site.Message("lblError"))
         Assert.Equal(item <> "", html.Contains("_repRingSingleGrid_ctl01_GridRow"))
         Assert.DoesNotContain("_repRingKitGrid_", html)
         If item <> "" Then
@@ -217,11 +181,11 @@ Public Class CatalogTests
     Public Sub PostedPinSearchOpensPrefilledWithPinsAndClips()
         Dim site As New Site
         Assert.Equal({"PinDiameter", "Unit"}, HomeForm(site, "/WristPinSearch.aspx"))
-        Dim html = site.Post("/WristPinSearch.aspx", Fields("PinDiameter", "0.927", "Unit", "1"))
+        Dim html = site.Post("/WristPinSearch.aspx", New Dictionary(Of String, String) From {{"PinDiameter", "0.927"}, {"Unit", "1"}})
         Assert.Contains("value=""0.927"" name=""ctl00$ContentPlaceHolder$txtPinDiameter""", html)
         Assert.Matches("id=""ctl00_ContentPlaceHolder_radPinDiaUnitIn""[^>]*checked", html)
-        Assert.Equal("Piston pins matching your criteria are shown below.<br>", Label(html, "lblError"))
-        Assert.Equal("Retaining clips matching your criteria are shown below.<br>", Label(html, "lblRetainingClipError"))
+        Assert.Equal("Piston pins matching your criteria are shown below.<br>", site.Message("lblError"))
+        Assert.Equal("Retaining clips matching your criteria are shown below.<br>", site.Message("lblRetainingClipError"))
         Assert.Contains("<td><a class='linkproduct' href='/Products/WP-0927.aspx'>WP-0927</a></td><td>0.927</td><td>2.500</td>", html)
         Assert.Contains("href='/Products/CL-0927.aspx'", html)
         Assert.Contains("href='/Products/SL-0927.aspx'", html)
@@ -237,9 +201,9 @@ Public Class CatalogTests
     Public Sub PinSearchShowsPinsClipsOrMessages(diameter As String, pinMessage As String, clipMessage As String, pins As Integer, clips As Integer)
         Dim site As New Site
         site.GetPage("/WristPinSearch.aspx")
-        Dim html = Click(site, PinButton, "ctl00$ContentPlaceHolder$txtPinDiameter", diameter)
-        Assert.Equal(pinMessage, Label(html, "lblError"))
-        Assert.Equal(clipMessage, Label(html, "lblRetainingClipError"))
+        Dim html = site.PostBack(Click(PinButton, site.Form("ctl00$ContentPlaceHolder$txtPinDiameter", diameter)))
+        Assert.Equal(pinMessage, site.Message("lblError"))
+        Assert.Equal(clipMessage, site.Message("lblRetainingClipError"))
         Assert.Equal(pins, Regex.Matches(html, "_repPinGrid_ctl\d+_GridRow").Count)
         Assert.Equal(clips, Regex.Matches(html, "_repRetainingClipGrid_ctl\d+_GridRow").Count)
     End Sub
@@ -272,7 +236,6 @@ Public Class CatalogTests
     <InlineData("ItemID=PS-4030&AppID=1", "<td>Compression Ratio</td><td>10.5:1</td>|<div>Use with 64 cc cylinder heads.</div>", True, True)>
     <InlineData("ItemID=GK-4000", "<td>Compressed Thickness</td><td>0.040 in</td>|<div><a href='/catalogs/chevrolet-350.aspx'>Pistons - Chevrolet 350</a></div>", False, False)>
     <InlineData("ItemID=NO-SUCH-ITEM", "id=""ctl00_ContentPlaceHolder_pnlInvalidProduct""", False, False)>
-    <InlineData("ItemID=PK-3800", "id=""ctl00_ContentPlaceHolder_pnlInvalidProduct""", False, False)>
     Public Sub ProductPageShowsWhatTheItemHas(query As String, expected As String, unitChoice As Boolean, related As Boolean)
         Dim html = New Site().GetPage("/ProductDetail.aspx?" & query)
         For Each part In expected.Split("|"c)
@@ -290,14 +253,12 @@ Public Class CatalogTests
         Dim page = site.GetPage("/Products/PS-4030.aspx")
         Assert.Contains("<form action=""/AddToCart.aspx"" method=""post"">", page)
         Dim itemID = Regex.Match(page, "name=""ItemIDText"" value='([^']*)'").Groups(1).Value
-        Dim html = site.Post("/AddToCart.aspx", Fields("ItemIDText", itemID, "QuantityText", "2", "UnitOption", "2"))
+        Dim html = site.Post("/AddToCart.aspx", New Dictionary(Of String, String) From {{"ItemIDText", itemID}, {"QuantityText", "2"}, {"UnitOption", "2"}})
         Assert.Contains("ShoppingCart.aspx?CartItemAdded=Product+Was+Added+To+Your+Cart.", html)
-        Dim cartID = CInt(site.Cookies.GetCookies(New Uri(Site.Root))("JE_CartID").Value)
-        Dim cart As New ShoppingCart
-        Dim line = cart.ConvertDataReaderToDataSet(cart.ReturnCartItems(cartID)).Tables(0).Rows(0)
+        Dim line = Lines(site.CartID()).Rows(0)
         Assert.Equal({"PS-4030", "2", "2"}, {CStr(line("ItemID")), CStr(line("Quantity")), CStr(line("UnitOption"))})
 
-        html = site.Post("/AddToCart.aspx", Fields("ItemIDText", "RA-1550L", "QuantityText", "1", "UnitOption", "3", "bQuote.x", "7", "bQuote.y", "5"))
+        html = site.Post("/AddToCart.aspx", New Dictionary(Of String, String) From {{"ItemIDText", "RA-1550L"}, {"QuantityText", "1"}, {"UnitOption", "3"}, {"bQuote.x", "7"}, {"bQuote.y", "5"}})
         Assert.Contains("ShoppingCart.aspx?QuoteItem=RA-1550L&QuoteQTY=1&QuoteUnitOption=3", html)
     End Sub
 

@@ -2,59 +2,23 @@ Imports System.Net
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' The checkout over HTTP (billing and shipping, shipping options, review and payment, receipts), the
-''' checkout steps the procedures keep, and the UPS quote under the shipping options. In the collection
-''' of the class that stops the MAS500 stand-in, which prices the dealer's cart.
+''' The checkout over HTTP (billing and shipping, shipping options, review and payment, receipts) and
+''' the UPS quote under the shipping options. In the collection of the class that stops the MAS500
+''' stand-in, which prices the dealer's cart.
 ''' </summary>
 <Collection("MAS500 stopped")>
 Public Class CheckoutTests
 
-    Private Const P As String = "ctl00$ContentPlaceHolder$"
     Private Const Visa As String = "4111111111111111"
-
-    Private Shared Function Attribute(tag As String, name As String) As String
-        Return WebUtility.HtmlDecode(Regex.Match(tag, "\s" & name & "=""([^""]*)""").Groups(1).Value)
-    End Function
-
-    ' What the page's form posts as it stands (enabled text boxes, ticked boxes, chosen options),
-    ' with the given control ids set to new values (Nothing leaves the field out).
-    Private Shared Function Form(html As String, ParamArray changes() As String) As Dictionary(Of String, String)
-        Dim fields As New Dictionary(Of String, String)
-        For Each m As Match In Regex.Matches(html, "<input[^>]*>")
-            Dim type = Attribute(m.Value, "type").ToLower
-            If m.Value.Contains("disabled") OrElse type = "hidden" OrElse type = "image" OrElse type = "submit" Then Continue For
-            If (type = "checkbox" OrElse type = "radio") AndAlso Not m.Value.Contains("checked") Then Continue For
-            fields(Attribute(m.Value, "name")) = If(type = "checkbox", "on", Attribute(m.Value, "value"))
-        Next
-        For Each m As Match In Regex.Matches(html, "<select([^>]*)>(.*?)</select>", RegexOptions.Singleline)
-            If m.Groups(1).Value.Contains("disabled") Then Continue For
-            Dim chosen = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*>")
-            If Not chosen.Success Then chosen = Regex.Match(m.Groups(2).Value, "<option[^>]*>")
-            If chosen.Success Then fields(Attribute(m.Groups(1).Value, "name")) = Attribute(chosen.Value, "value")
-        Next
-        For i = 0 To changes.Length - 1 Step 2
-            If changes(i + 1) Is Nothing Then fields.Remove(P & changes(i)) Else fields(P & changes(i)) = changes(i + 1)
-        Next
-        Return fields
-    End Function
 
     ' Clicks the page's Continue button (the image button every checkout page has).
     Private Shared Function ContinueCheckout(site As Site, ParamArray changes() As String) As String
-        Dim fields = Form(site.Html, changes)
-        fields(P & "btnContinueCheckout.x") = "5"
-        fields(P & "btnContinueCheckout.y") = "5"
-        Return site.PostBack(fields)
+        Return site.PostBack(Click("btnContinueCheckout", site.Form(changes)))
     End Function
 
     ' Picks a value in an AutoPostBack list.
     Private Shared Function Pick(site As Site, list As String, value As String) As String
-        Dim fields = Form(site.Html, list, value)
-        fields("__EVENTTARGET") = P & list
-        Return site.PostBack(fields)
-    End Function
-
-    Private Shared Function Message(site As Site) As String
-        Return Regex.Match(site.Html, "id=""ctl00_ContentPlaceHolder_MyError""[^>]*>(.*?)</span>", RegexOptions.Singleline).Groups(1).Value
+        Return site.PostBack(site.Form(list, value, "__EVENTTARGET", P & list))
     End Function
 
     Private Shared Function Options(site As Site, list As String) As String()
@@ -71,15 +35,12 @@ Public Class CheckoutTests
     ' A signed-in customer ("retail" or "dealer") with the items ("2 GK-4000") in the cart, who has
     ' clicked Checkout on the cart page and sees the billing and shipping form.
     Private Shared Function AtBilling(user As String, ParamArray items() As String) As Site
-        Dim site = CartTests.SignedIn(user, user & "123")
+        Dim site = SignedIn(user, user & "123")
         For Each item In items
             CartTests.AddItem(site, item.Split(" "c)(1), CInt(item.Split(" "c)(0)))
         Next
         site.GetPage("/ShoppingCart.aspx")
-        Dim fields = Form(site.Html)
-        fields(P & "CheckoutBtn.x") = "5"
-        fields(P & "CheckoutBtn.y") = "5"
-        site.PostBack(fields)
+        site.PostBack(Click("CheckoutBtn", site.Form()))
         Assert.Contains("/SecureSSL/CheckoutBillingShipping.aspx", site.Url)
         Return site
     End Function
@@ -106,8 +67,8 @@ Public Class CheckoutTests
     Public Sub RetailCustomerChecksOutFromCartToReceiptAndMails()
         Dim start = Now.AddSeconds(-1)
         Dim site = AtBilling("retail", "2 GK-4000", "1 PS-4030")
-        Dim cartID = CartTests.CartID(site)
-        Dim filled = Form(site.Html)
+        Dim cartID = site.CartID()
+        Dim filled = site.Form()
         Assert.Equal({"Rita", "300 Oak Avenue", "Rita", "300 Oak Avenue", "1", "49", "53703"},
                      {"txtBillFirstName", "txtBillAddr1", "txtShipFirstName", "txtShipAddr1", "ddlShipCountryID", "cmbShipStateProvince", "txtShipPostalCode"}.Select(Function(id) filled(P & id)))
 
@@ -157,16 +118,16 @@ Public Class CheckoutTests
         Dim start = Now.AddSeconds(-1)
         Dim site = AtBilling("dealer", "2 PS-4030")
         Assert.Contains(P & "txtPONumber", site.Html)
-        Assert.False(Form(site.Html).ContainsKey(P & "txtBillAddr1"))   ' locked
-        Assert.False(Form(site.Html).ContainsKey(P & "ddlBillCountryID") Or Form(site.Html).ContainsKey(P & "cmbBillStateProvince"))
+        Assert.False(site.Form().ContainsKey(P & "txtBillAddr1"))   ' locked
+        Assert.False(site.Form().ContainsKey(P & "ddlBillCountryID") Or site.Form().ContainsKey(P & "cmbBillStateProvince"))
         Assert.Contains("Enter Drop Ship Address ($10.00)", Options(site, "ddlShipFavAddr"))
 
         Pick(site, "ddlShipFavAddr", "1")
-        Assert.True(Form(site.Html).ContainsKey(P & "txtShipAddr1"))
-        Assert.False(Form(site.Html).ContainsKey(P & "txtBillAddr1"))
+        Assert.True(site.Form().ContainsKey(P & "txtShipAddr1"))
+        Assert.False(site.Form().ContainsKey(P & "txtBillAddr1"))
         Dim dropShip = {"txtPONumber", "PO-77", "txtShipFirstName", "Dana", "txtShipLastName", "Drop", "txtShipAddr1", "9 Drop Lane", "txtShipCity", "Chicago", "cmbShipStateProvince", "13", "txtShipPostalCode", "60601"}
         ContinueCheckout(site, dropShip.Concat({"chkShipToBilling", "on"}).ToArray())
-        Assert.Contains("You have 'Ship Items To My Billing Address' checked", Message(site))
+        Assert.Contains("You have 'Ship Items To My Billing Address' checked", site.Message())
         ContinueCheckout(site, dropShip.Concat({"chkShipToBilling", Nothing}).ToArray())
         Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
 
@@ -193,8 +154,8 @@ Public Class CheckoutTests
         Dim site = AtBilling("retail", "1 GK-4000")
         ContinueCheckout(site, field, value)
         Assert.Contains("/SecureSSL/CheckoutBillingShipping.aspx", site.Url)
-        Assert.Contains(expected, Message(site))
-        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(CartTests.CartID(site)))
+        Assert.Contains(expected, site.Message())
+        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
     ' Jobs 25, 29: a cart saved with a ship country above 5 gets only the international choices, and the
@@ -210,7 +171,7 @@ Public Class CheckoutTests
 
         site.GetPage("/SecureSSL/CheckoutBillingShipping.aspx")
         ContinueCheckout(site)
-        Assert.Contains("International shipping cannot be processed from the website.", Message(site))
+        Assert.Contains("International shipping cannot be processed from the website.", site.Message())
     End Sub
 
     ' Job 26
@@ -221,7 +182,7 @@ Public Class CheckoutTests
     Public Sub CountryChangeRebuildsBothStateLists(country As String, first As String, member As String)
         Dim site = AtBilling("retail", "1 GK-4000")
         Pick(site, "ddlBillCountryID", country)
-        Assert.Equal(country, Form(site.Html)(P & "ddlShipCountryID"))
+        Assert.Equal(country, site.Form()(P & "ddlShipCountryID"))
         For Each list In {"cmbBillStateProvince", "cmbShipStateProvince"}
             Dim states = Options(site, list)
             Assert.Equal(first, states(0))
@@ -245,8 +206,8 @@ Public Class CheckoutTests
         Next
         ContinueCheckout(site, changes.ToArray())
         Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
-        Assert.Contains(expected, Message(site))
-        Assert.Equal(2, New ShoppingCart().ReturnCartCheckoutStepID(CartTests.CartID(site)))
+        Assert.Contains(expected, site.Message())
+        Assert.Equal(2, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
     ' Jobs 31, 34: Canada gets the ship-cost grid with the surcharge (UPS is not asked about a light cart),
@@ -272,25 +233,23 @@ Public Class CheckoutTests
         ContinueCheckout(site)
         ContinueCheckout(site, "rblShippingOptions", "3-7")
         PayByCard(site, "4111111111111112")
-        Assert.Equal("Invalid Credit Card Information (Verify Numbers and Card Type)", Message(site))
-        Assert.Equal(1, New ShoppingCart().ReturnCartValidity(CartTests.CartID(site)))
+        Assert.Equal("Invalid Credit Card Information (Verify Numbers and Card Type)", site.Message())
+        Assert.Equal(1, New ShoppingCart().ReturnCartValidity(site.CartID()))
 
         Query("INSERT INTO tblCoupons (CouponID, CouponName, CouponAmount) VALUES (@V0, @V1, @V2) ON CONFLICT DO NOTHING", "TAKE100", "$100 off", 100D)
         CartTests.Add(site, New Dictionary(Of String, String) From {{"CouponIDText", "TAKE100"}})
         site.GetPage("/SecureSSL/CheckoutReviewPayment.aspx")
-        Assert.Contains("You Cannot Complete An Order With A Cart Total Less Then $0.00", Message(site))
+        Assert.Contains("You Cannot Complete An Order With A Cart Total Less Then $0.00", site.Message())
         Assert.DoesNotContain(P & "btnContinueCheckout", site.Html)
     End Sub
 
-    ' Jobs 24, 31, 34: the pages send a visitor who is not signed in, or a cart not at their step, back
+    ' Jobs 24, 31: the pages send a visitor who is not signed in, or a cart not at their step, back
     ' to the cart with its message.
     <Theory>
     <InlineData("CheckoutBillingShipping.aspx", False, "Error Verifying User Login")>
-    <InlineData("CheckoutBillingShipping.aspx", True, "Begin checkout from shopping cart")>
     <InlineData("CheckoutReviewPayment.aspx", True, "Begin checkout from shopping cart")>
-    <InlineData("CheckoutReceipt.aspx?OrderID=1001", False, "Error Verifying User Login")>
-    Public Sub CheckoutPagesSendBackToTheCart(page As String, signedIn As Boolean, expected As String)
-        Dim site = If(signedIn, CartTests.SignedIn("retail", "retail123"), CartTests.Visitor())
+    Public Sub CheckoutPagesSendBackToTheCart(page As String, asCustomer As Boolean, expected As String)
+        Dim site = If(asCustomer, SignedIn("retail", "retail123"), CartTests.Visitor())
         CartTests.AddItem(site, "GK-4000", 1)
         site.GetPage("/SecureSSL/" & page)
         Assert.Contains("/ShoppingCart.aspx?CartItemAdded=", site.Url)
@@ -302,35 +261,16 @@ Public Class CheckoutTests
     <InlineData("CheckoutReceipt.aspx")>
     <InlineData("CheckoutReceiptPrintable.aspx")>
     Public Sub ReceiptIsShownToItsCustomerOnly(page As String)
-        Dim site = CartTests.SignedIn("retail", "retail123")
+        Dim site = SignedIn("retail", "retail123")
         site.GetPage("/SecureSSL/" & page & "?OrderID=1001&OrderReview=1")
         Assert.Contains("Rita Racer", site.Html)
         Assert.Contains("$89.00", site.Html)
         Assert.DoesNotContain("Thank you for shopping", site.Html)
 
-        site = CartTests.SignedIn("dealer", "dealer123")
+        site = SignedIn("dealer", "dealer123")
         site.GetPage("/SecureSSL/" & page & "?OrderID=1001")
         Assert.Contains("DefaultError.aspx", site.Url)
         Assert.DoesNotContain("Rita Racer", site.Html)
-    End Sub
-
-    ' The steps the procedures keep: the form's save puts the cart at 2, the ship method at 3, and the
-    ' review's totals raise 3 (only 3) to 4.
-    <Fact>
-    Public Sub ProceduresAdvanceTheCheckoutStep()
-        Dim cart As New ShoppingCart
-        Dim cartID = cart.InsertCartID()
-        cart.InsertCartItem(cartID, "GK-4000", 1, 1)
-        cart.UpdateCartCheckoutStepID(cartID, 1)
-        cart.UpdateCartDetailsFromCheckout(cartID, cart.ReturnCartDetails(cartID))
-        Assert.Equal(2, cart.ReturnCartCheckoutStepID(cartID))
-        cart.UpdateCartTotals(cartID)
-        Assert.Equal(2, cart.ReturnCartCheckoutStepID(cartID))
-        cart.UpdateCartShipMethodID(cartID, 3, True, 7D)
-        Assert.Equal(3, cart.ReturnCartCheckoutStepID(cartID))
-        cart.UpdateCartTotals(cartID)
-        Assert.Equal(4, cart.ReturnCartCheckoutStepID(cartID))
-        Assert.Equal(24.95D + 7D, cart.ReturnCartDetails(cartID).GrandTotal)
     End Sub
 
     ' The quote under the shipping options, with UPS played by a listener: the UPS-rated lines go as

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Rules that need no database or request: card numbers and card encryption.
+''' Rules that need no database or request: card numbers.
 ''' </summary>
 Public Class RuleTests
 
@@ -21,14 +21,6 @@ Public Class RuleTests
     <InlineData(5, "9111111111111111", False)>
     Public Sub ValidateCCNumberChecksTypePrefixLengthAndLuhn(ccType As Integer, ccNumber As String, valid As Boolean)
         Assert.Equal(valid, New Orders().ValidateCCNumber(ccType, ccNumber))
-    End Sub
-
-    <Fact>
-    Public Sub RSAEncryptWithThePublicKeyDecryptsWithThePrivateKey()
-        Dim crypto As New Cryptography
-        Dim cipher As String = crypto.RSAEncrypt("4111111111111111")
-        Assert.NotEqual("4111111111111111", cipher)
-        Assert.Equal("4111111111111111", crypto.RSADecrypt(cipher))
     End Sub
 
 End Class

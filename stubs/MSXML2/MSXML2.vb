@@ -95,14 +95,10 @@ Namespace MSXML2
             End Set
         End Property
 
-        ' Loads another document, or a file or URL given as a string. False when it holds no XML.
+        ' Loads another document (a responseXML). False when it holds no XML.
         Public Function load(ByVal xmlSource As Object) As Boolean Implements DOMDocument40.load
             Try
-                If TypeOf xmlSource Is XmlDocument Then
-                    document.LoadXml(CType(xmlSource, XmlDocument).OuterXml)
-                Else
-                    document.Load(CStr(xmlSource))
-                End If
+                document.LoadXml(CType(xmlSource, XmlDocument).OuterXml)
                 Return document.DocumentElement IsNot Nothing
             Catch ex As Exception
                 Return False

@@ -30,30 +30,13 @@ Public Class PMIWS
         Return CustomerInfo(custID, billERPAddrID, shipERPAddrID)
     End Function
 
-    ' All addresses of the customer.
-    <WebMethod(), SoapHeader("AuthHeaderVBValue")>
-    Public Function ReturnERPCustomerAddresses(ByVal custID As String) As DataSet
-        CheckHeader()
-        Dim data As DataSet = ERPData()
-        Dim addresses As DataTable = data.Tables("Address").Clone()
-        addresses.TableName = "Addresses"
-        For Each address As DataRow In data.Tables("Address").Rows
-            If CStr(address("CustID")) = custID Then addresses.ImportRow(address)
-        Next
-        Return Answer(addresses)
-    End Function
-
-    ' One row per requested item the ERP knows: its stock, list price and the customer's price.
+    ' One row per requested item the ERP knows: the customer's price and the stock.
     <WebMethod(), SoapHeader("AuthHeaderVBValue")>
     Public Function ReturnItemStockAndPrices(ByVal custID As String, ByVal productList() As String) As DataSet
         CheckHeader()
         Dim data As DataSet = ERPData()
         Dim discount As Decimal = DealerDiscountPct(data, custID)
         Dim items As New DataTable("Items")
-        items.Columns.Add("ItemID", GetType(String))
-        items.Columns.Add("ItemDesc", GetType(String))
-        items.Columns.Add("ListPrice", GetType(Decimal))
-        items.Columns.Add("DiscountPct", GetType(Decimal))
         items.Columns.Add("Price", GetType(Decimal))
         items.Columns.Add("QtyOnHand", GetType(Integer))
         items.Columns.Add("LeadTime", GetType(DateTime))
@@ -61,8 +44,7 @@ Public Class PMIWS
             For Each itemID As String In productList
                 Dim item As DataRow = FindRow(data.Tables("Item"), "ItemID", itemID)
                 If item IsNot Nothing Then
-                    Dim listPrice As Decimal = Number(item("ListPrice"))
-                    items.Rows.Add(itemID, item("ItemDesc"), listPrice, discount, Math.Round(listPrice * (100 - discount) / 100, 2), _
+                    items.Rows.Add(Math.Round(Number(item("ListPrice")) * (100 - discount) / 100, 2), _
                                    CInt(Number(item("QtyOnHand"))), DateTime.Today.AddDays(CDbl(Number(item("LeadTimeDays")))))
                 End If
             Next
@@ -78,8 +60,6 @@ Public Class PMIWS
         Dim data As DataSet = ERPData()
         Dim discount As Decimal = DealerDiscountPct(data, custID)
         Dim calcs As New DataTable("PricingCalcs")
-        calcs.Columns.Add("ItemID", GetType(String))
-        calcs.Columns.Add("ItemQty", GetType(Integer))
         For Each name As String In New String() {"SingleListPrice", "ProductMultiplier", "UPCharge", "FlatRateDiscountPct", "QTYDiscount", "SinglePrice", "SetPrice"}
             calcs.Columns.Add(name, GetType(Decimal))
         Next
@@ -99,7 +79,7 @@ Public Class PMIWS
                             qtyDiscount = Number(qtyBreak("UnitDiscount"))
                         End If
                     Next
-                    calcs.Rows.Add(item("ItemID"), qty, Number(item("ListPrice")), Number(item("ProductMultiplier")), Number(item("UPCharge")), _
+                    calcs.Rows.Add(Number(item("ListPrice")), Number(item("ProductMultiplier")), Number(item("UPCharge")), _
                                    (100 - discount) / 100, qtyDiscount, Number(item("ListPrice")), Number(item("SetPrice")), CInt(Number(item("SetQuantity"))))
                 End If
             Next
@@ -117,8 +97,8 @@ Public Class PMIWS
     Private Function CustomerInfo(ByVal custID As String, ByVal billAddrKey As Integer, ByVal shipAddrKey As Integer) As DataSet
         Dim data As DataSet = ERPData()
         Dim info As New DataTable("CustomerInfo")
-        Dim customerColumns() As String = {"CustID", "CustName", "ApprovedDealer", "CreditLimitUsed", "PmtTermsKey", "ShipMethKey", "TaxExempt", "FreeUpgradeShipping"}
-        Dim addressColumns() As String = {"AddrKey", "AddrName", "AddrLine1", "AddrLine2", "AddrLine3", "AddrLine4", "AddrLine5", "City", "State", "PostalCode", "Country", "Phone"}
+        Dim customerColumns() As String = {"ApprovedDealer", "CreditLimitUsed", "PmtTermsKey", "ShipMethKey", "TaxExempt", "FreeUpgradeShipping"}
+        Dim addressColumns() As String = {"AddrName", "AddrLine1", "AddrLine2", "AddrLine3", "AddrLine4", "AddrLine5", "City", "State", "PostalCode", "Country", "Phone"}
         For Each name As String In customerColumns
             info.Columns.Add(name)
         Next

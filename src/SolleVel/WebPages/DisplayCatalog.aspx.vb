@@ -2,6 +2,7 @@ Imports System.Web
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
+Imports WebHelpers
 Imports ZenmeVo.SolleVel.BusinessClasses
 
 Namespace SolleVel.WebPages
