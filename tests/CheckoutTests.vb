@@ -118,8 +118,9 @@ Public Class CheckoutTests
         Dim start = Now.AddSeconds(-1)
         Dim site = AtBilling("dealer", "2 PS-4030")
         Assert.Contains(P & "txtPONumber", site.Html)
-        Assert.False(site.Form().ContainsKey(P & "txtBillAddr1"))   ' locked
-        Assert.False(site.Form().ContainsKey(P & "ddlBillCountryID") Or site.Form().ContainsKey(P & "cmbBillStateProvince"))
+        Dim posted = site.Form()
+        Assert.False(posted.ContainsKey(P & "txtBillAddr1"))   ' locked
+        Assert.False(posted.ContainsKey(P & "ddlBillCountryID") Or posted.ContainsKey(P & "cmbBillStateProvince"))
         Assert.Contains("Enter Drop Ship Address ($10.00)", Options(site, "ddlShipFavAddr"))
 
         Pick(site, "ddlShipFavAddr", "1")
