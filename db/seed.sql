@@ -49,10 +49,10 @@ INSERT INTO tblPaymentMethods (PaymentMethodID, PaymentMethodDesc) VALUES
 INSERT INTO tblProducts (ItemID, ProdDesc, ProductType, ItemTypeID, ItemType, Status, SetQuantity,
                          SinglePrice, SetPrice, ShipWeight, BoreSize, StockSingle, StockSet, StockL, StockR) VALUES
     ('GK-4000', 'Head gasket, 4.000 in bore', 'Gasket', 6, 'Gaskets', 'A', 1, 24.9500, NULL, 0.5, 4.0000, 40, NULL, NULL, NULL),
-    ('PS-4030', 'Forged piston, 4.030 in bore', 'Piston', 1, 'Single Pistons', 'A', 8, 89.0000, 680.0000, 1.2, 4.0300, 20, 2, NULL, NULL),
-    ('RA-1550L', 'Rocker arm, 1.55 ratio', 'Valvetrain', 5, 'Cams and Valves', 'A', 2, 45.0000, 85.0000, 0.4, NULL, 9, 3, 5, 4),
+    ('PS-4030', 'Forged piston, 4.030 in bore', 'Piston', 1, 'Single Pistons', 'A', 8, 89.0000, 712.0000, 1.2, 4.0300, 20, 2, NULL, NULL),
+    ('RA-1550L', 'Rocker arm, 1.55 ratio', 'Valvetrain', 5, 'Cams and Valves', 'A', 2, 45.0000, 90.0000, 0.4, NULL, 9, 3, 5, 4),
     ('WP-0927', 'Wrist pin, 0.927 in', 'Wrist Pin', 7, 'Misc Items', 'A', 1, 18.5000, NULL, 0.3, NULL, 0, NULL, NULL, NULL),
-    ('PK-3800', 'Piston kit, 3.800 in bore (discontinued)', 'Piston Kit', 2, 'Piston Kits', 'I', 6, 95.0000, 540.0000, 7.5, 3.8000, 0, 0, NULL, NULL);
+    ('PK-3800', 'Piston kit, 3.800 in bore (discontinued)', 'Piston Kit', 2, 'Piston Kits', 'I', 6, 95.0000, 570.0000, 7.5, 3.8000, 0, 0, NULL, NULL);
 
 -- Admin customer 1 (the web service requires CustomerID 1). Password 'admin123':
 -- SHA-1 of its UTF-16LE bytes.

@@ -13,7 +13,7 @@ INSERT INTO tblProducts (ItemID, ProdDesc, ProductType, ItemTypeID, ItemType, St
     ('CL-0927', 'Round wire lock, 0.927 in pin', 'Retaining Clip', 7, 'Misc Items', 'A', 1, 1.2500, NULL, 0.01, NULL, 200, NULL, NULL, NULL),
     ('SL-0927', 'Spiral lock, 0.927 in pin', 'Retaining Clip', 7, 'Misc Items', 'A', 1, 2.1000, NULL, 0.01, NULL, 150, NULL, NULL, NULL),
     ('WP-0866', 'Wrist pin, 0.866 in (22 mm)', 'Wrist Pin', 7, 'Misc Items', 'A', 1, 15.0000, NULL, 0.2, NULL, 30, NULL, NULL, NULL),
-    ('PS-3189', 'Forged piston, 81.0 mm bore', 'Piston', 1, 'Single Pistons', 'A', 4, 99.0000, 380.0000, 0.9, 3.1890, 12, 3, NULL, NULL),
+    ('PS-3189', 'Forged piston, 81.0 mm bore', 'Piston', 1, 'Single Pistons', 'A', 4, 99.0000, 396.0000, 0.9, 3.1890, 12, 3, NULL, NULL),
     ('PS-3780', 'Forged piston, 96.0 mm bore', 'Piston', 1, 'Single Pistons', 'A', 1, 139.0000, NULL, 0.9, 3.7800, 6, NULL, NULL, NULL);
 
 INSERT INTO tblOnlineCatalogs (CatalogID, CatalogURL, Identifier, Description, CatalogImage, TabText, PageTitle,

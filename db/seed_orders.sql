@@ -17,10 +17,10 @@ SELECT o.id, o.customer, o.placed, o.status, 'I', 'Internet - ', o.payment, CASE
        CASE WHEN o.erp IS NOT NULL THEN nullif(c.ERPCustID, '') END
 FROM (VALUES
     -- pending: not yet taken by the ERP
-    (2001, 2, timestamp '2026-12-10 08:15', 1, 2, 'PO-7731', 879.6000, 0.0000, '', NULL::timestamp, NULL),
+    (2001, 2, timestamp '2026-12-10 08:15', 1, 2, 'PO-7731', 911.6000, 0.0000, '', NULL::timestamp, NULL),
     (2002, 3, timestamp '2026-12-11 19:40', 1, 1, '', 37.0000, -25.0000, '', NULL, NULL),
     -- processing: in the ERP
-    (2003, 2, timestamp '2026-12-02 10:05', 1, 2, 'PO-7690', 170.0000, 0.0000, '', NULL, 'SO-6003'),
+    (2003, 2, timestamp '2026-12-02 10:05', 1, 2, 'PO-7690', 180.0000, 0.0000, '', NULL, 'SO-6003'),
     -- shipped and canceled
     (2004, 3, timestamp '2026-11-25 12:00', 3, 1, '', 24.9500, -25.0000, '1Z999AA10123456806',
      timestamp '2026-11-27 16:30', 'SO-6004'),
@@ -29,9 +29,9 @@ FROM (VALUES
 JOIN tblCustomers c ON c.CustomerID = o.customer;
 
 INSERT INTO tblOrderItems (OrderID, ItemID, Quantity, UnitOption, Price) VALUES
-    (2001, 'PS-4030', 1, 2, 680.0000), (2001, 'GK-4000', 8, 1, 24.9500),
+    (2001, 'PS-4030', 1, 2, 712.0000), (2001, 'GK-4000', 8, 1, 24.9500),
     (2002, 'WP-0927', 2, 1, 18.5000), (2002, 'SPRING25', 1, 1, -25.0000),
-    (2003, 'RA-1550L', 2, 2, 85.0000),
+    (2003, 'RA-1550L', 2, 2, 90.0000),
     (2004, 'GK-4000', 1, 1, 24.9500), (2004, 'SPRING25', 1, 1, -25.0000),
     (2005, 'PS-4030', 1, 1, 89.0000), (2005, 'SAVE10', 1, 1, -10.0000);
 

@@ -122,8 +122,8 @@ Public Class CartTests
             {"ItemIDText", "PS-4030"}, {"QuantityText", "3"}, {"UnitOption", "2"}, {"bQuote.x", "2"}, {"bQuote.y", "2"}})
         Assert.Contains("QuoteItem=PS-4030&QuoteQTY=3&QuoteUnitOption=2", site.Url)
         Assert.Contains("Forged piston, 4.030 in bore", html)
-        Assert.Contains("$680.00", html)
-        Assert.Contains("$2,040.00", html)
+        Assert.Contains("$712.00", html)
+        Assert.Contains("$2,136.00", html)
         Assert.Contains("DashYellowLight", html)   ' 2 sets in stock, 3 asked
         Assert.Contains("document.Buy.ItemIDText.value = 'PS-4030';document.Buy.QuantityText.value = '3';", html)
         Assert.Contains("<form name=""Buy"" action=""/AddToCart.aspx""", html)

@@ -176,7 +176,7 @@ Public Class WebServiceTests
         Assert.Equal("PO-7731", CStr(cart.Element(ws + "PONumber")))
         Assert.Equal("dealer@northwind.example", CStr(cart.Element(ws + "BillEmail")))
         Assert.Equal("UPS Ground", CStr(cart.Element(ws + "ShipMethodDesc")))
-        Assert.Equal(889.55D, CDec(cart.Element(ws + "GrandTotal")))
+        Assert.Equal(921.55D, CDec(cart.Element(ws + "GrandTotal")))
     End Sub
 
     ' Job 110
