@@ -40,14 +40,14 @@ Public Class AddToCart
                 Dim zResults As Integer
 
                 If WebHelpers.ValueItemID <> "" Then
-                    zResults = oShoppingCart.InsertCartItem(cartId, WebHelpers.ValueItemID, WebHelpers.ValueQuantity, WebHelpers.ValueUnitOption)
-
                     ItemPrice = ERPHelper.ReturnItemPrice(WebHelpers.ValueItemID)
 
-                    ' A price of zero or less overrides whatever the insert returned with -1,
-                    ' which the user sees as "Product Not Found".
-                    If ERPHelper.ReturnItemPrice(WebHelpers.ValueItemID) <= 0 Then
+                    ' An item priced at zero or less is not added. The result is -1, which the
+                    ' user sees as "Product Not Found".
+                    If ItemPrice <= 0 Then
                         zResults = -1 'Add 2 cart failed due to price
+                    Else
+                        zResults = oShoppingCart.InsertCartItem(cartId, WebHelpers.ValueItemID, WebHelpers.ValueQuantity, WebHelpers.ValueUnitOption)
                     End If
 
                     ' The cookie date is in the past, so the browser drops it and a cart id is
@@ -124,7 +124,7 @@ Public Class AddToCart
 
                         RowNum += 1
 
-                    Loop While RowNum <= 9
+                    Loop While RowNum <= 8
                     Dim oShoppingCart As New ShoppingCart
                     Dim cartId As Integer = WebHelpers.ReturnCartIdFromCookie(True)
                     Dim zResults As Integer
@@ -143,9 +143,9 @@ Public Class AddToCart
                             ' Every row is added with unit option 2.
                             zResults = oShoppingCart.InsertCartItem(cartId, zThisItemID, zThisItemQuantity, 2)
 
-                            ' Only -1 and -2 are listed. For example, failed items A and B
+                            ' Results -1 to -6 are listed. For example, failed items A and B
                             ' give "A,B,".
-                            If zResults = -1 Or zResults = -2 Then
+                            If zResults = -1 Or zResults = -2 Or zResults = -3 Or zResults = -4 Or zResults = -5 Or zResults = -6 Then
                                 CartAddedErrorMessage = CartAddedErrorMessage & zThisItemID & ","
                             End If
                         End If
@@ -154,12 +154,11 @@ Public Class AddToCart
                     If CartAddedErrorMessage.Length > 0 Then
                         CartAddedErrorMessage = "Problem Adding: " & CartAddedErrorMessage
                     Else
-                        ' Spaces are written as + because the text goes straight into the
-                        ' query string.
-                        CartAddedErrorMessage = "Products+Were+Added+To+Your+Cart"
+                        CartAddedErrorMessage = "Products Were Added To Your Cart"
                     End If
 
-                    Response.Redirect("ShoppingCart.aspx?CartItemAdded=" & CartAddedErrorMessage, False)
+                    ' The message is URL-encoded for the query string.
+                    Response.Redirect("ShoppingCart.aspx?CartItemAdded=" & HttpUtility.UrlEncode(CartAddedErrorMessage), False)
 
                 ElseIf WebHelpers.ValueQuoteSubmit <> "" And WebHelpers.ValueItemID <> "" Then
                     Dim sScript As String = "<script>window.open('ShoppingCart.aspx?QuoteItem=" & ScriptUrlValue(WebHelpers.ValueItemID) & "&QuoteQTY=" & ScriptUrlValue(WebHelpers.ValueQuantity) & "&QuoteUnitOption=" & ScriptUrlValue(WebHelpers.ValueUnitOption) & "','_parent');</script>"

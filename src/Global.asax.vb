@@ -28,7 +28,7 @@ Public Class Global_asax
                 strRequestedURL = strRequestedURL.Replace("'", "").Replace("drop", "").Replace("delete", "").Replace("insert", "").Replace(";", "").Replace("update", "")
 
                 If (UCase(strRequestedURL).Contains("?GCLID=")) Then
-                    strCustomPageInfo = strRequestedURL.Substring(strRequestedURL.IndexOf("?") + 1, strRequestedURL.Length - strRequestedURL.IndexOf("?") - 1)
+                    strCustomPageInfo = Request.RawUrl.Substring(Request.RawUrl.IndexOf("?") + 1)
                     strRequestedURL = (strRequestedURL.Substring(0, strRequestedURL.IndexOf("?")))
                 End If
 

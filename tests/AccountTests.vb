@@ -219,20 +219,21 @@ Public Class AccountTests
         Dim site = NewAccount(userID)
         site.GetPage("/SecureSSL/ChangePasswordPage.aspx")
         Assert.Equal(userID, Value(site, "txtUserID"))
-        site.PostBack(Click("btnSavePassword", Fields("txtPassword", "changed1", "txtConfirmPW", "changed1")))
+        site.PostBack(Click("btnSavePassword", Fields("txtOldPassword", "secret1", "txtPassword", "changed1", "txtConfirmPW", "changed1")))
         Assert.Equal("Your Password Has Been Changed.", site.Message())
         Assert.EndsWith("/Default.aspx", SignedIn(userID, "changed1").Url)
         Assert.Equal("** Incorrect Username Or Password! **", SignedIn(userID, "secret1").Message("Message"))
     End Sub
 
     <Theory>
-    <InlineData("changed1", "changed2", "Passwords Do Not Match Or They Are Not Long Enough.")>
-    <InlineData("=user", "=user", "Passwords Cannot Be The Same As Your User Name")>
-    Public Sub ChangePasswordRefusesWithItsMessage(password As String, confirm As String, expected As String)
+    <InlineData("secret1", "changed1", "changed2", "Passwords Do Not Match Or They Are Not Long Enough.")>
+    <InlineData("secret1", "=user", "=user", "Passwords Cannot Be The Same As Your User Name")>
+    <InlineData("secret2", "changed1", "changed1", "Old Password Is Not Valid.")>
+    Public Sub ChangePasswordRefusesWithItsMessage(oldPassword As String, password As String, confirm As String, expected As String)
         Dim userID = NewUserID()
         Dim site = NewAccount(userID)
         site.GetPage("/SecureSSL/ChangePasswordPage.aspx")
-        site.PostBack(Click("btnSavePassword", Fields("txtPassword", password.Replace("=user", userID), "txtConfirmPW", confirm.Replace("=user", userID))))
+        site.PostBack(Click("btnSavePassword", Fields("txtOldPassword", oldPassword, "txtPassword", password.Replace("=user", userID), "txtConfirmPW", confirm.Replace("=user", userID))))
         Assert.Equal(expected, site.Message())
         Assert.EndsWith("/Default.aspx", SignedIn(userID, "secret1").Url)
     End Sub
@@ -246,14 +247,15 @@ Public Class AccountTests
         Dim site As New Site
         site.GetPage("/SecureSSL/ForgottenPassword.aspx")
         Dim page = site.Html
-        site.PostBack(Click("btnEmailPW", Fields("txtEmail", userID.ToUpper & "@test.example")))
-        Assert.Equal("Your Password Will Be Sent Shortly.", site.Message())
+        Const Control As String = P & "ForgottenPassword$"   ' the user control on the page
+        site.PostBack(Click(Control & "btnEmailPW", Fields(Control & "txtEmail", userID.ToUpper & "@test.example")))
+        Assert.Equal("Your Password Will Be Sent Shortly.", site.Message("ForgottenPassword_MyError"))
         Dim mail = Site.MailsSince(since).Single(Function(m) m.Contains("UserID: " & userID & vbCrLf))
         Assert.Contains("To: " & userID.ToUpper & "@test.example", mail)
         Assert.EndsWith("/Default.aspx", SignedIn(userID, Regex.Match(mail, "Password: (\S+)").Groups(1).Value).Url)
         site.Html = page
-        site.PostBack(Click("btnEmailPW", Fields("txtEmail", "nobody@nowhere.example")))
-        Assert.Equal("Email Address Not Found.", site.Message())
+        site.PostBack(Click(Control & "btnEmailPW", Fields(Control & "txtEmail", "nobody@nowhere.example")))
+        Assert.Equal("Email Address Not Found.", site.Message("ForgottenPassword_MyError"))
     End Sub
 
     ' Job 48

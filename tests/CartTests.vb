@@ -83,8 +83,9 @@ Public Class CartTests
             {"ItemIDText2", "PS-4030"}, {"QuantityText2", "1"},
             {"ItemIDText3", "NO-SUCH-ITEM"}, {"QuantityText3", "2"},
             {"ItemIDText4", "RA-1550L"}, {"QuantityText4", "0"},
+            {"ItemIDText5", "PK-3800"}, {"QuantityText5", "1"},
             {"ItemIDText9", "WP-0927"}, {"QuantityText9", "1"}})
-        Assert.Contains("Problem Adding: NO-SUCH-ITEM,", html)
+        Assert.Contains("Problem Adding: NO-SUCH-ITEM,PK-3800,", html)
         Dim items = Lines(site.CartID())
         Assert.Equal({"GK-4000", "PS-4030", "WP-0927"}, items.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ItemID"))).OrderBy(Function(s) s).ToArray())
         Assert.Equal(2, CInt(items.Select("ItemID = 'PS-4030'")(0)("UnitOption")))
@@ -186,10 +187,12 @@ Public Class CartTests
         Dim site = SignedIn("dealer", "dealer123")
         AddItem(site, "GK-4000", 2)
         AddItem(site, "PS-4030", 1, 2)
-        ' The ERP has no price: AddToCart says so, but the line is in the cart until the cart is shown.
+        ' The ERP has no price: AddToCart says so and adds nothing. A line without a MAS500 price that is
+        ' in the cart all the same goes when the cart is shown.
         Assert.Contains("Product+Not+Found.", site.Post("/AddToCart.aspx", New Dictionary(Of String, String) From {{"ItemIDText", NotPriced}}))
         Dim cartID = site.CartID()
-        Assert.NotNull(Line(cartID, NotPriced))
+        Assert.Null(Line(cartID, NotPriced))
+        Call New ShoppingCart().InsertCartItem(cartID, NotPriced, 1, 1)
 
         Dim html = site.GetPage("/ShoppingCart.aspx")
         Assert.Null(Line(cartID, NotPriced))

@@ -72,7 +72,7 @@ Public Class CheckoutTests
         Assert.Equal({"Rita", "300 Oak Avenue", "Rita", "300 Oak Avenue", "1", "49", "53703"},
                      {"txtBillFirstName", "txtBillAddr1", "txtShipFirstName", "txtShipAddr1", "ddlShipCountryID", "cmbShipStateProvince", "txtShipPostalCode"}.Select(Function(id) filled(P & id)))
 
-        ContinueCheckout(site)
+        ContinueCheckout(site, "txtBillAddr2", "Units 5 & 6", "txtShipAddr2", "Units 5 & 6")
         Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
         Dim offered = Choices(site)
         Assert.Equal("3-7", offered("Ground Service - ($7.00)"))   ' subtotal 138.90, under 150
@@ -84,7 +84,7 @@ Public Class CheckoutTests
         Assert.Contains("/SecureSSL/CheckoutReviewPayment.aspx", site.Url)
         Assert.Equal(4, New ShoppingCart().ReturnCartCheckoutStepID(cartID))
         Dim shipCost = CDec(twoDay.Split("-"c)(1))
-        For Each shown In {"Rita Racer", "Madison, WI", "UPS 2nd Day Air", "$138.90", shipCost.ToString("C", Globalization.CultureInfo.GetCultureInfo("en-US"))}
+        For Each shown In {"Rita Racer", "300 Oak Avenue<br>Units 5 &amp; 6", "Madison, WI", "UPS 2nd Day Air", "$138.90", shipCost.ToString("C", Globalization.CultureInfo.GetCultureInfo("en-US"))}
             Assert.Contains(shown, site.Html)
         Next
 
@@ -99,12 +99,13 @@ Public Class CheckoutTests
         Assert.Equal("Credit Card", details.PaymentMethodDesc)
         Assert.Equal(138.9D + shipCost, details.GrandTotal)
         Assert.Equal(Visa, New Cryptography().RSADecrypt(CStr(Query("SELECT CCNumber FROM tblOrders WHERE OrderID = @V0", order))))
+        Assert.Equal("123", New Cryptography().RSADecrypt(CStr(Query("SELECT CCCSCNo FROM tblOrders WHERE OrderID = @V0", order))))
         Assert.Equal(0, New ShoppingCart().ReturnCartValidity(cartID))
 
         Dim mails = OrderMails(start, order)
         Assert.Equal(2, mails.Count)
         Assert.Contains(mails, Function(m) m.Contains("To: rita@racer.example") AndAlso m.Contains("Redline Parts Order Confirmation #:" & order) AndAlso m.Contains("GK-4000 - Head gasket"))
-        Assert.Contains(mails, Function(m) m.Contains("To: orders@redline-parts.example"))
+        Assert.Contains(mails, Function(m) m.Contains("From: orders@redline-parts.example") AndAlso m.Contains("To: sales@redline-group.example"))
 
         site.GetPage("/SecureSSL/CheckoutReceiptPrintable.aspx?OrderID=" & order)
         Assert.Contains("Rita Racer", site.Html)
@@ -159,20 +160,23 @@ Public Class CheckoutTests
         Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
-    ' Jobs 25, 29: a cart saved with a ship country above 5 gets only the international choices, and the
-    ' form refuses it afterwards.
+    ' Jobs 25, 29: the form refuses a ship country above 5; a cart that holds one all the same (saved
+    ' from the account) gets only the international choices.
     <Fact>
-    Public Sub ShippingAbroadGetsInternationalChoicesThenIsRefused()
+    Public Sub ShippingAbroadIsRefusedAndGetsOnlyInternationalChoices()
         Dim site = AtBilling("retail", "1 GK-4000")
         Pick(site, "ddlBillCountryID", "6")
         ContinueCheckout(site)
-        Assert.Contains("International Shipping", site.Html)
-        Assert.Equal({"17-0.00", "18-0.00", "21-0.00"}, Choices(site).Values)
-        Assert.Matches("checked=""checked"" value=""21-0.00""|value=""21-0.00""[^>]*checked", site.Html)
+        Assert.Contains("International shipping cannot be processed from the website.", site.Message())
+        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
 
         site.GetPage("/SecureSSL/CheckoutBillingShipping.aspx")
         ContinueCheckout(site)
-        Assert.Contains("International shipping cannot be processed from the website.", site.Message())
+        Query("UPDATE tblCarts SET ShipCountryID = 6 WHERE CartID = @V0", site.CartID())
+        site.GetPage("/SecureSSL/CheckoutShippingOptions.aspx")
+        Assert.Contains("International Shipping", site.Html)
+        Assert.Equal({"17-0.00", "18-0.00", "21-0.00"}, Choices(site).Values)
+        Assert.Matches("checked=""checked"" value=""21-0.00""|value=""21-0.00""[^>]*checked", site.Html)
     End Sub
 
     ' Job 26
@@ -234,6 +238,8 @@ Public Class CheckoutTests
         ContinueCheckout(site)
         ContinueCheckout(site, "rblShippingOptions", "3-7")
         PayByCard(site, "4111111111111112")
+        Assert.Equal("Invalid Credit Card Information (Verify Numbers and Card Type)", site.Message())
+        PayByCard(site, "1111111111111111")
         Assert.Equal("Invalid Credit Card Information (Verify Numbers and Card Type)", site.Message())
         Assert.Equal(1, New ShoppingCart().ReturnCartValidity(site.CartID()))
 

@@ -197,12 +197,12 @@ Public Class WebServiceTests
         Assert.Equal("UPSGND", CStr(row.Element("ShipmentMethodCode")))
     End Sub
 
-    ' Job 112: the mail goes when the order is shipped (3) and has no tracking number after the update.
+    ' Job 112: the mail goes when the order is shipped (3) and had no tracking number before the update.
     <Theory>
-    <InlineData(3, "", 1)>
-    <InlineData(3, "1Z999AA10123456817", 0)>
-    <InlineData(1, "", 0)>
-    Public Sub UpdateErpOrderDetailsStoresTheAnswerAndMailsAShipmentWithoutTracking(status As Integer, tracking As String, mails As Integer)
+    <InlineData(3, "", 1, "A tracking number was not available")>
+    <InlineData(3, "1Z999AA10123456817", 1, "InquiryNumber=1Z999AA10123456817")>
+    <InlineData(1, "", 0, "")>
+    Public Sub UpdateErpOrderDetailsStoresTheAnswerAndMailsTheShipment(status As Integer, tracking As String, mails As Integer, text As String)
         Dim orderID = NewOrder(Nothing)
         Dim erpID = NewErpID()
         Dim since = Date.Now
@@ -213,7 +213,7 @@ Public Class WebServiceTests
                                 "CASE WHEN ShipDate IS NULL THEN 'False' ELSE 'True' END FROM tblOrders WHERE OrderID = @V0", orderID)))
         Dim sent = ShipmentMails(since, orderID)
         Assert.Equal(mails, sent.Count)
-        If mails > 0 Then Assert.Contains("A tracking number was not available", sent(0))
+        If mails > 0 Then Assert.Contains(text, sent(0))
     End Sub
 
     ' Job 113

@@ -6,6 +6,7 @@
 <table>
 <tr><td><b>User ID:</b></td><td><asp:TextBox ID="txtUserID" runat="server" ReadOnly="true" />
 <asp:RequiredFieldValidator ID="rfvUserName" runat="server" ControlToValidate="txtUserID" Text="*" /></td></tr>
+<tr><td><b>Old Password:</b></td><td><asp:TextBox ID="txtOldPassword" runat="server" TextMode="Password" /></td></tr>
 <tr><td><b>New Password:</b></td><td><asp:TextBox ID="txtPassword" runat="server" TextMode="Password" />
 <asp:RequiredFieldValidator ID="rfvPassword" runat="server" ControlToValidate="txtPassword" Text="*" /></td></tr>
 <tr><td><b>Confirm Password:</b></td><td><asp:TextBox ID="txtConfirmPW" runat="server" TextMode="Password" />

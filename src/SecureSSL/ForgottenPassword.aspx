@@ -1,10 +1,6 @@
-<%@ Page Language="VB" MasterPageFile="~/ZendaVex.master" Inherits="ZenmeVo.SolleVel.WebPages.ForgottenPassword" Title="Forgotten Password" %>
+<%@ Page Language="VB" MasterPageFile="~/ZendaVex.master" Inherits="ZenmeVo.SolleVel.BaseClasses.WebPage" Title="Forgotten Password" %>
+<%@ Register Src="~/SolleVel/WebPages/ForgottenPassword.ascx" TagPrefix="uc" TagName="ForgottenPassword" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder" runat="server">
 <h1>Forgotten Password</h1>
-<form id="frmForgottenPW" runat="server">
-<asp:Label ID="MyError" runat="server" EnableViewState="false" />
-<p><b>Email Address:</b> <asp:TextBox ID="txtEmail" runat="server" />
-<asp:RequiredFieldValidator ID="txtEmailValidator" runat="server" ControlToValidate="txtEmail" Text="*" /></p>
-<asp:ImageButton ID="btnEmailPW" runat="server" ImageUrl="/Images/sendpassword.gif" AlternateText="Send Password" />
-</form>
+<uc:ForgottenPassword ID="ForgottenPassword" runat="server" />
 </asp:Content>

@@ -672,9 +672,10 @@ Namespace SolleVel.BaseClasses
                 ' OpenSubKey returns Nothing when the key is absent, so GetValue then throws. A
                 ' missing value yields Nothing. The process needs read access to this key under
                 ' HKEY_LOCAL_MACHINE.
-                Dim UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
+                Using UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
 
-                Return CStr(UIKey.GetValue("PMIWebServiceUN"))
+                    Return CStr(UIKey.GetValue("PMIWebServiceUN"))
+                End Using
             Catch ex As Exception
                 Throw ex
             End Try
@@ -682,9 +683,10 @@ Namespace SolleVel.BaseClasses
 
         Public Function ReturnPMIWebServicePW() As String
             Try
-                Dim UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
+                Using UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
 
-                Return CStr(UIKey.GetValue("PMIWebServicePW"))
+                    Return CStr(UIKey.GetValue("PMIWebServicePW"))
+                End Using
             Catch ex As Exception
                 Throw ex
             End Try
@@ -712,8 +714,7 @@ Namespace SolleVel.BaseClasses
                 resultSet.Tables.Add(table)
 
                 ' Only the current result set is copied, and values are placed by ordinal, so
-                ' schema order and field order must match. The reader is neither advanced to the
-                ' next result nor closed; the caller keeps ownership.
+                ' schema order and field order must match. The reader is closed at the end.
                 Do While reader.Read()
                     newRow = table.NewRow()
 
@@ -727,6 +728,8 @@ Namespace SolleVel.BaseClasses
                 Return resultSet
             Catch ex As Exception
                 Throw ex
+            Finally
+                reader.Close()
             End Try
         End Function
 

@@ -270,9 +270,8 @@ Namespace SolleVel.BaseClasses
                 'Return the dataset
                 Return dataSet
             Catch
-                ' On any error this returns the DataSet built so far, which may be empty or hold
-                ' part of the rows. It never returns Nothing.
-                Return dataSet
+                ' Any error while reading the schema or the rows reaches the caller.
+                Throw
             Finally
                 'Make sure the reader is closed
                 reader.Close()
@@ -286,17 +285,18 @@ Namespace SolleVel.BaseClasses
         Protected Function GetFirstRowAsHashTable(ByVal data As SqlDataReader) As Hashtable
             Dim hashTable As New Hashtable
             Try
-                ' The result of Read is ignored. With no rows, GetValue throws and an empty
-                ' Hashtable is returned. Duplicate column names also end in an empty Hashtable.
-                data.Read() 'Get the first row..
-                'For each field in the row
-                For i As Integer = 0 To data.FieldCount - 1
-                    'Add the field value with the datafield as a key
-                    hashTable.Add(data.GetName(i), data.GetValue(i))
-                Next
+                ' With no rows an empty Hashtable is returned. Errors, duplicate column names among
+                ' them, reach the caller.
+                If data.Read() Then 'Get the first row..
+                    'For each field in the row
+                    For i As Integer = 0 To data.FieldCount - 1
+                        'Add the field value with the datafield as a key
+                        hashTable.Add(data.GetName(i), data.GetValue(i))
+                    Next
+                End If
                 Return hashTable
             Catch ex As Exception
-                Return New Hashtable
+                Throw
             Finally
                 'Make sure to close the data reader...
                 data.Close()
@@ -317,7 +317,12 @@ Namespace SolleVel.BaseClasses
         Private Function GetReader() As SqlDataReader
             connection.Open()
             ' With CloseConnection, closing the reader also closes the connection.
-            Return command.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                Return command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                connection.Close()
+                Throw
+            End Try
         End Function
 
         'Gets the number of affected rows from a stored procedure
@@ -326,8 +331,11 @@ Namespace SolleVel.BaseClasses
             ' when the procedure sets NOCOUNT ON.
             Dim rtnValue As Integer
             connection.Open()
-            rtnValue = command.ExecuteNonQuery
-            connection.Close()
+            Try
+                rtnValue = command.ExecuteNonQuery
+            Finally
+                connection.Close()
+            End Try
             Return rtnValue
         End Function
         'adds a returnValue param then runs the command
@@ -337,8 +345,11 @@ Namespace SolleVel.BaseClasses
             command.Parameters.Add("returnValue", SqlDbType.Int)
             command.Parameters("returnValue").Direction = ParameterDirection.ReturnValue
             connection.Open()
-            command.ExecuteNonQuery()
-            connection.Close()
+            Try
+                command.ExecuteNonQuery()
+            Finally
+                connection.Close()
+            End Try
             Return CLng(command.Parameters("returnValue").Value)
         End Function
 
@@ -350,8 +361,11 @@ Namespace SolleVel.BaseClasses
             command.Parameters(rv).Direction = ParameterDirection.Output
 
             connection.Open()
-            command.ExecuteNonQuery()
-            connection.Close()
+            Try
+                command.ExecuteNonQuery()
+            Finally
+                connection.Close()
+            End Try
             Return CStr(command.Parameters(rv).Value)
         End Function
 
@@ -361,16 +375,22 @@ Namespace SolleVel.BaseClasses
             connection.Open()
             ' Returns the first column of the first row. The result is Nothing when there are no
             ' rows and DBNull when that value is NULL.
-            rtnValue = command.ExecuteScalar
-            connection.Close()
+            Try
+                rtnValue = command.ExecuteScalar
+            Finally
+                connection.Close()
+            End Try
             Return rtnValue
         End Function
 
         'Runs a stored procedure that doens't return values
         Private Sub RunNonQuery()
             connection.Open()
-            command.ExecuteNonQuery()
-            connection.Close()
+            Try
+                command.ExecuteNonQuery()
+            Finally
+                connection.Close()
+            End Try
         End Sub
 
 

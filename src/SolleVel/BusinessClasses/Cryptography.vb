@@ -26,28 +26,32 @@ Namespace SolleVel.BusinessClasses
             cspParams.KeyContainerName = "Calmero_Key"
             ' prevents storing in user profile
             cspParams.Flags = CspProviderFlags.UseMachineKeyStore
-            ' instantiate with a specific key container
-            Dim rsa As New RSACryptoServiceProvider(cspParams)
+            ' instantiate with a specific key container; a new key pair is 2048 bits
+            Dim rsa As New RSACryptoServiceProvider(2048, cspParams)
 
-            ' CreateNew throws IOException if the file exists. If the second file exists, the
-            ' first file has already been created.
-            pkStream = New FileStream("C:\PKey.bin", FileMode.CreateNew)
-            mkStream = New FileStream("C:\MKey.bin", FileMode.CreateNew)
+            ' The files go where valuePKLocation and valueMKLocation point. CreateNew throws
+            ' IOException if a file exists. If the second file exists, the first file has already
+            ' been created.
+            Try
+                pkStream = New FileStream(WebHelpers.valuePKLocation, FileMode.CreateNew)
+                mkStream = New FileStream(WebHelpers.valueMKLocation, FileMode.CreateNew)
 
-            pkWriter = New StreamWriter(pkStream)
-            mkWriter = New StreamWriter(mkStream)
+                pkWriter = New StreamWriter(pkStream)
+                mkWriter = New StreamWriter(mkStream)
 
-            ' Retrieve the critical values
-            pkWriter.Write(rsa.ToXmlString(False))
-            ' Critical values -->> Pub + Private
-            ' Private key is needed for decryption
-            mkWriter.Write(rsa.ToXmlString(True))
+                ' Retrieve the critical values
+                pkWriter.Write(rsa.ToXmlString(False))
+                ' Critical values -->> Pub + Private
+                ' Private key is needed for decryption
+                mkWriter.Write(rsa.ToXmlString(True))
 
-            ' cleanup
-            pkWriter.Flush()
-            mkWriter.Flush()
-            pkStream.Close()
-            mkStream.Close()
+                pkWriter.Flush()
+                mkWriter.Flush()
+            Finally
+                ' cleanup
+                If pkStream IsNot Nothing Then pkStream.Close()
+                If mkStream IsNot Nothing Then mkStream.Close()
+            End Try
 
         End Sub
 
@@ -66,6 +70,7 @@ Namespace SolleVel.BusinessClasses
                 ' key generated with encoding in UTF-8... using default here may lead to various exceptions
                 Dim reader As StreamReader = File.OpenText(WebHelpers.valuePKLocation)
                 publicKey = reader.ReadToEnd
+                reader.Close()
                 ' encrypt parameter will have to be converted into bytes via UTF-8 encoding
                 ' byte = plaintext character... BEFORE encryption
                 dataToEncrypt = System.Text.Encoding.UTF8.GetBytes(plainText)
@@ -81,17 +86,17 @@ Namespace SolleVel.BusinessClasses
                 ' load the public key to the client
                 rsaCSP.FromXmlString(publicKey)
                 ' The False argument selects PKCS#1 v1.5 padding, and decryption must use the
-                ' same. With the default 1024-bit key the input can be at most 117 bytes.
+                ' same. With a 2048-bit key the input can be at most 245 bytes.
                 ' Non-ASCII characters take 2 to 4 UTF-8 bytes each.
                 encryptedData = rsaCSP.Encrypt(dataToEncrypt, False)
 
-                ' free resources
-                rsaCSP.Clear()
-                reader.Close()
                 Return Convert.ToBase64String(encryptedData)
             Catch e As CryptographicException
                 ' Only CryptographicException is caught. File errors pass through unchanged.
                 Throw e
+            Finally
+                ' free resources
+                If rsaCSP IsNot Nothing Then rsaCSP.Clear()
             End Try
         End Function
 
@@ -110,6 +115,7 @@ Namespace SolleVel.BusinessClasses
                 'Hard keying.. 
                 Dim reader As StreamReader = File.OpenText(WebHelpers.valueMKLocation)
                 privateKey = reader.ReadToEnd
+                reader.Close()
                 ' Malformed Base64 throws FormatException, which is not caught here.
                 encryptedData = Convert.FromBase64String(cipherText)
 
@@ -123,14 +129,13 @@ Namespace SolleVel.BusinessClasses
                 rsaCSP.FromXmlString(privateKey)
                 decryptedData = rsaCSP.Decrypt(encryptedData, False)
 
-                ' free resources
-                rsaCSP.Clear()
-                reader.Close()
-
                 ' returns the characters to be used
                 Return System.Text.Encoding.UTF8.GetString(decryptedData)
             Catch e As CryptographicException
                 Throw e
+            Finally
+                ' free resources
+                If rsaCSP IsNot Nothing Then rsaCSP.Clear()
             End Try
         End Function
     End Class

@@ -156,6 +156,11 @@ Public Class Orders
 
     Public Sub UpdateERPOrderInfo(ByVal orderID As Integer, ByVal orderStatusID As Integer, ByVal shipTrackingNumber As String, ByVal erpOrderID As String, ByVal erpCustomerID As String)
         Try
+            ' The order is read before the update, so the check below sees its earlier tracking number
+            Dim browser As New Orders
+            Dim oCart As ShoppingCart.CartDetails
+            oCart = browser.ReturnOrderDetails(orderID)
+
             CreateCommand("spwcOrderUpdateERPOrderInfo")
             AddParameter("OrderID", orderID)
             AddParameter("OrderStatusID", orderStatusID)
@@ -164,11 +169,7 @@ Public Class Orders
             AddParameter("ERPCustomerID", erpCustomerID)
             RunCommand(OutputType.IgnoreRows)
 
-            ' Check to See if Orders status has been updated to Shipped and Tracking Number information has populated
-            Dim browser As New Orders
-            Dim oCart As ShoppingCart.CartDetails
-            oCart = browser.ReturnOrderDetails(orderID)
-
+            ' Check to See if Orders status has been updated to Shipped and had no Tracking Number before
             If WebHelpers.SafeCastString(oCart.ShipTrackingNumber) = "" And orderStatusID = 3 Then
 
                 SendTrackingNumber(orderID, shipTrackingNumber, oCart.BillEmail, oCart.ShipEmail)
@@ -186,7 +187,7 @@ Public Class Orders
 
             For Each drow As DataRow In dsClosedOrders.Tables(0).Rows
                 sSQL = sSQL & "Update tblOrders Set ShipTrackingNumber = '" & Replace(WebHelpers.SafeCastString(drow("TrackingNumber")), "'", "''") & "', " & _
-                        "ShipDate = '" & Now & "', OrderStatusID = " & WebHelpers.SafeCastInteger(drow("WebOrderStatusID")) & _
+                        "ShipDate = '" & Now.ToString("s") & "', OrderStatusID = " & WebHelpers.SafeCastInteger(drow("WebOrderStatusID")) & _
                         " Where RTRIM(ERPOrderID) = '" & Replace(WebHelpers.SafeCastString(drow("ERPOrderNo")), "'", "''") & "'; "
             Next
 

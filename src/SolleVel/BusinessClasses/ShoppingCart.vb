@@ -550,6 +550,7 @@ Namespace SolleVel.BusinessClasses
                     Dim myMasPriceCode As Integer = 0
                     For Each dr As DataRow In dsCartItems.Tables(0).Rows
                         myMASItemKey = 0
+                        myUnitMeasKey = 0
                         dsPriceInfo = wsMasterService.GetItemInfo(WebHelpers.SafeCastString(myMas500User), WebHelpers.SafeCastString(dr("ItemID")).Trim, myMASPriceClass, WebHelpers.SafeCastInteger(dr("Quantity")))
 
                         If dsPriceInfo.Tables("ItemInfo").Rows.Count > 0 Then
@@ -579,6 +580,8 @@ Namespace SolleVel.BusinessClasses
 
             Catch ex As Exception
                 Throw ex
+            Finally
+                CType(wsMasterService, System.ServiceModel.ICommunicationObject).Abort()
             End Try
 
         End Sub

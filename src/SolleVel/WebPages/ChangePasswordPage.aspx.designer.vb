@@ -42,6 +42,15 @@ Partial Public Class ChangePasswordPage
     Protected WithEvents rfvUserName As Global.System.Web.UI.WebControls.RequiredFieldValidator
 
     '''<summary>
+    '''txtOldPassword control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents txtOldPassword As Global.System.Web.UI.WebControls.TextBox
+
+    '''<summary>
     '''txtPassword control.
     '''</summary>
     '''<remarks>

@@ -44,7 +44,7 @@ Partial Public Class ChangePasswordPage
                 Dim oCustomer As New BusinessClasses.Customers
                 Dim intUserID As Integer
 
-                intUserID = WebHelpers.ValueUserIdentity()
+                intUserID = oCustomer.ReturnCustomerID(txtUserID.Text, sha.ComputeHash(Encoding.Unicode.GetBytes(txtOldPassword.Text)))
 
                 If intUserID = WebHelpers.ValueUserIdentity() Then
                     'Update Password In Account

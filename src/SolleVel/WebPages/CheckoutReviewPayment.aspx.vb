@@ -110,22 +110,22 @@ Public Class CheckoutReviewPayment
 
             lblGrandTotal.Text = MyCartDetails.GrandTotal.ToString("C")
             'Populate the billing address
-            lblBillFirstLastName.Text = MyCartDetails.BillFirstName & " " & MyCartDetails.BillLastName
-            lblBillAddressLine1And2.Text = MyCartDetails.BillAddressLine1 & CStr(IIf(Len(MyCartDetails.BillAddressLine2) > 0, "<br>", "")) & MyCartDetails.BillAddressLine2
-            lblBillCityState.Text = MyCartDetails.BillCity & ", " & MyCartDetails.BillStateProvinceAbbr
-            lblBillPostalCode.Text = MyCartDetails.BillPostalCode
-            lblBillCountryAbbr.Text = MyCartDetails.BillCountryName
-            lblBillPhone.Text = MyCartDetails.BillPhone
-            lblBillEmail.Text = MyCartDetails.BillEmail
+            lblBillFirstLastName.Text = Server.HtmlEncode(MyCartDetails.BillFirstName & " " & MyCartDetails.BillLastName)
+            lblBillAddressLine1And2.Text = Server.HtmlEncode(MyCartDetails.BillAddressLine1) & CStr(IIf(Len(MyCartDetails.BillAddressLine2) > 0, "<br>", "")) & Server.HtmlEncode(MyCartDetails.BillAddressLine2)
+            lblBillCityState.Text = Server.HtmlEncode(MyCartDetails.BillCity & ", " & MyCartDetails.BillStateProvinceAbbr)
+            lblBillPostalCode.Text = Server.HtmlEncode(MyCartDetails.BillPostalCode)
+            lblBillCountryAbbr.Text = Server.HtmlEncode(MyCartDetails.BillCountryName)
+            lblBillPhone.Text = Server.HtmlEncode(MyCartDetails.BillPhone)
+            lblBillEmail.Text = Server.HtmlEncode(MyCartDetails.BillEmail)
             'Populate the shipping address
-            lblShipFirstLastName.Text = MyCartDetails.ShipFirstName & " " & MyCartDetails.ShipLastName
-            lblShipAddressLine1And2.Text = MyCartDetails.ShipAddressLine1 & CStr(IIf(Len(MyCartDetails.ShipAddressLine2) > 0, "<br>", "")) & MyCartDetails.ShipAddressLine2
-            lblShipCityState.Text = MyCartDetails.ShipCity & ", " & MyCartDetails.ShipStateProvinceAbbr
-            lblShipPostalCode.Text = MyCartDetails.ShipPostalCode
-            lblShipCountryAbbr.Text = MyCartDetails.ShipCountryName
-            lblShipPhone.Text = MyCartDetails.ShipPhone
-            lblShipEmail.Text = MyCartDetails.ShipEmail
-            lblShipMethodDesc.Text = MyCartDetails.ShipMethodDesc
+            lblShipFirstLastName.Text = Server.HtmlEncode(MyCartDetails.ShipFirstName & " " & MyCartDetails.ShipLastName)
+            lblShipAddressLine1And2.Text = Server.HtmlEncode(MyCartDetails.ShipAddressLine1) & CStr(IIf(Len(MyCartDetails.ShipAddressLine2) > 0, "<br>", "")) & Server.HtmlEncode(MyCartDetails.ShipAddressLine2)
+            lblShipCityState.Text = Server.HtmlEncode(MyCartDetails.ShipCity & ", " & MyCartDetails.ShipStateProvinceAbbr)
+            lblShipPostalCode.Text = Server.HtmlEncode(MyCartDetails.ShipPostalCode)
+            lblShipCountryAbbr.Text = Server.HtmlEncode(MyCartDetails.ShipCountryName)
+            lblShipPhone.Text = Server.HtmlEncode(MyCartDetails.ShipPhone)
+            lblShipEmail.Text = Server.HtmlEncode(MyCartDetails.ShipEmail)
+            lblShipMethodDesc.Text = Server.HtmlEncode(MyCartDetails.ShipMethodDesc)
             If MyCartDetails.GrandTotal < 0 Then
                 MyError.Text = "You Cannot Complete An Order With A Cart Total Less Then $0.00<br><br>"
                 btnContinueCheckout.Visible = False
@@ -229,7 +229,7 @@ Public Class CheckoutReviewPayment
             CreditCardExpDate = CCMonth.SelectedValue & "/" & CCYear.SelectedValue
             CreditCardCSC = CCCSCNumber.Text
 
-            If CreditCardType > 0 And CreditCardName.Length > 0 And CreditCardNumber.Length >= 13 And CreditCardExpDate.Length = 5 And CreditCardCSC.Length >= 3 And IsNumeric(CreditCardNumber) = True And IsNumeric(CreditCardCSC) = True And (objOrders.ValidateCCNumber(CreditCardType, CreditCardNumber) = True Or CreditCardNumber = "1111111111111111") Then
+            If CreditCardType > 0 And CreditCardName.Length > 0 And CreditCardNumber.Length >= 13 And CreditCardExpDate.Length = 5 And CreditCardCSC.Length >= 3 And IsNumeric(CreditCardNumber) = True And IsNumeric(CreditCardCSC) = True And objOrders.ValidateCCNumber(CreditCardType, CreditCardNumber) = True Then
                 ValidCreditCard = True
             Else
                 ValidCreditCard = False
@@ -237,6 +237,7 @@ Public Class CheckoutReviewPayment
             If ValidCreditCard = True Or UseOpenAccount = True Or UseCompanyCheck = True Then
                 If ValidCreditCard = True Then
                     CreditCardNumber = MyCrypto.RSAEncrypt(CreditCardNumber)
+                    CreditCardCSC = MyCrypto.RSAEncrypt(CreditCardCSC)
                     PaymentType = 1
                 Else
                     CreditCardType = 6
@@ -265,8 +266,9 @@ Public Class CheckoutReviewPayment
                 MyOrderID = objOrders.InsertOrder(MyCartID, MyCustomerID, CreditCardType, CreditCardName, CreditCardNumber, CreditCardExpDate, CreditCardCSC, PaymentType, OrderCreationMode, OrderSource & " - " & Left(txtComment.Text, 485))
                 If MyOrderID > 0 Then
                     'On Successfull Order Submission Delete the cart and send a confimation email
+                    Dim MyOrderItems As SqlDataReader = Nothing
                     Try
-                        Dim MyOrderItems As SqlDataReader = objOrders.ReturnOrderItems(MyOrderID)
+                        MyOrderItems = objOrders.ReturnOrderItems(MyOrderID)
                         MyCartDetails = objOrders.ReturnOrderDetails(MyOrderID)
                         Dim Body As String
                         Body = Body & "Thank you for shopping at www.redline-parts.example today, your confirmation number is: " & CStr(MyOrderID) & vbCrLf & vbCrLf
@@ -336,9 +338,11 @@ Public Class CheckoutReviewPayment
                             WebHelpers.SendSMTPMail("orders@redline-parts.example", MyCartDetails.ShipEmail, "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
                         End If
                         'Send email to sales staff about all new orders.
-                        WebHelpers.SendSMTPMail("sales@redline-group.example", "orders@redline-parts.example", "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
+                        WebHelpers.SendSMTPMail("orders@redline-parts.example", "sales@redline-group.example", "", "Redline Parts Confirmation #:" & OrderNumberString, Body)
                     Catch ex As Exception
 
+                    Finally
+                        If MyOrderItems IsNot Nothing Then MyOrderItems.Close()
                     End Try
                     Try
                         Call objCart.DeleteCart(MyCartID)

@@ -64,9 +64,9 @@ Partial Public Class CheckoutBillingShipping
                         FillCartDetails() '  - Fill Shopping Cart Fields From Details Object
 
                         If (scDetails.ShipERPAddrID = 1) Then
-                            LockDealerFields()
-                        Else
                             UnLockDealerFields()
+                        Else
+                            LockDealerFields()
                         End If
                     End Try
 
@@ -361,10 +361,9 @@ Partial Public Class CheckoutBillingShipping
 
         ' Level Three Verifications
         'Verify That SHIPPING Address Is A State / Country We Do NOT Ship To Via Website
-        If (scDetails.ShipCountryID > 5) Then
-            ' This reads the shipping country stored in the cart when the click began. The country
-            ' posted now is saved only later, in UpdateCartDetailsFromCheckout. Ids 1 and 2 are
-            ' USA and Canada in the fixed list.
+        If (WebHelpers.SafeCastInteger(ddlShipCountryID.SelectedValue) > 5) Then
+            ' This reads the shipping country posted now, before UpdateCartDetailsFromCheckout
+            ' saves it. Ids 1 and 2 are USA and Canada in the fixed list.
             MyError.Text = "International shipping cannot be processed from the website.<br>" & _
                            "Please call the Sales Department to place an " & _
                            "international order."
@@ -677,6 +676,7 @@ Partial Public Class CheckoutBillingShipping
             ' The "#DEF4FC" tint goes with the postal code validator being on. White goes with it
             ' being off.
             rfvBillPostalCode.EnableClientScript = True
+            rfvBillPostalCode.Visible = True
             txtBillPostalCode.BackColor = Drawing.ColorTranslator.FromHtml("#DEF4FC")
         ElseIf (countryID = 2) Then
             cmbBillStateProvince.Items.Add(New ListItem("---Select Province---", "0"))
@@ -695,6 +695,7 @@ Partial Public Class CheckoutBillingShipping
             cmbBillStateProvince.Items.Add(New ListItem("Yukon", "64"))
 
             rfvBillPostalCode.EnableClientScript = True
+            rfvBillPostalCode.Visible = True
             txtBillPostalCode.BackColor = Drawing.ColorTranslator.FromHtml("#DEF4FC")
         Else
             ' Any country other than 1 or 2, including placeholder "0", gets a single "Not
@@ -768,6 +769,7 @@ Partial Public Class CheckoutBillingShipping
 
             txtShipPostalCode.BackColor = Drawing.ColorTranslator.FromHtml("#DEF4FC")
             rfvShipPostalCode.EnableClientScript = True
+            rfvShipPostalCode.Visible = True
         ElseIf (countryID = 2) Then
             cmbShipStateProvince.Items.Add(New ListItem("---Select Province---", "0"))
             cmbShipStateProvince.Items.Add(New ListItem("Alberta", "52"))
@@ -786,6 +788,7 @@ Partial Public Class CheckoutBillingShipping
 
             txtShipPostalCode.BackColor = Drawing.ColorTranslator.FromHtml("#DEF4FC")
             rfvShipPostalCode.EnableClientScript = True
+            rfvShipPostalCode.Visible = True
         Else
             ' The same as the billing side: value 69 and no postal code validator for countries
             ' without a state list.

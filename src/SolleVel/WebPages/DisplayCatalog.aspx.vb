@@ -77,17 +77,17 @@ Namespace SolleVel.WebPages
                     End If
 
                     If hshResult.Contains("MetaDesc") Then
-                        litDescription.Text = "<meta name='Description' content='" & sTitle & " " & hshResult("MetaDesc").ToString & "' />"
+                        litDescription.Text = "<meta name='Description' content='" & Server.HtmlEncode(sTitle & " " & hshResult("MetaDesc").ToString) & "' />"
                     Else
-                        litDescription.Text = "<meta name='Description' content='" & sTitle & "' />"
+                        litDescription.Text = "<meta name='Description' content='" & Server.HtmlEncode(sTitle) & "' />"
                     End If
 
                     If hshResult.Contains("MetaKeywords") Then
                         ' " - " is replaced before single spaces so it becomes one comma. For
                         ' example, "Ford - 302" gives "Ford,302" rather than "Ford,-,302".
-                        litKeywords.Text = "<meta name='Keywords' content='" & sTitle.Replace(" - ", ",").Replace(" ", ",") & ", " & hshResult("MetaKeywords").ToString & "' />"
+                        litKeywords.Text = "<meta name='Keywords' content='" & Server.HtmlEncode(sTitle.Replace(" - ", ",").Replace(" ", ",") & ", " & hshResult("MetaKeywords").ToString) & "' />"
                     Else
-                        litKeywords.Text = "<meta name='Keywords' content='" & sTitle.Replace(" - ", ",").Replace(" ", ",") & "' />"
+                        litKeywords.Text = "<meta name='Keywords' content='" & Server.HtmlEncode(sTitle.Replace(" - ", ",").Replace(" ", ",")) & "' />"
                     End If
 
                     If hshResult.Contains("GridTypeID") Then

@@ -2,7 +2,7 @@ Imports ZenmeVo.SolleVel.BusinessClasses.Customers
 
 Namespace SolleVel.WebPages
 Partial Class ForgottenPassword
-    Inherits ZenmeVo.SolleVel.BaseClasses.WebPage
+    Inherits ZenmeVo.SolleVel.BaseClasses.UserControl
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 

@@ -246,9 +246,17 @@ Partial Public Class CustomerDetailsPage
                 txtBillAddr1.Text = CustDetails.AddressLine1
                 txtBillAddr2.Text = CustDetails.AddressLine2
                 txtBillCity.Text = CustDetails.City
-                ddlBillCountryID.SelectedValue = CustDetails.CountryID.ToString
+                Try
+                    ddlBillCountryID.SelectedValue = CustDetails.CountryID.ToString
+                Catch ex As Exception
+
+                End Try
                 FillBillStateProv(CustDetails.CountryID)
-                cmbBillStateProvince.SelectedValue = CustDetails.StateProvinceID
+                Try
+                    cmbBillStateProvince.SelectedValue = CustDetails.StateProvinceID
+                Catch ex As Exception
+
+                End Try
                 txtBillPostalCode.Text = CustDetails.PostalCode
                 txtBillPhone.Text = CustDetails.Phone
 

@@ -90,7 +90,7 @@ Public Class RingSearch
                                 If linkBase = "" Then linkBase = "Please see catalog."
                                 ' The Literal's parent must be a server-side table cell. If the
                                 ' cast fails, this column's text is not set either.
-                                CType(controlCasted.Parent, System.Web.UI.HtmlControls.HtmlTableCell).Attributes.Add("onmouseover", "Tip('" & linkBase & "')")
+                                CType(controlCasted.Parent, System.Web.UI.HtmlControls.HtmlTableCell).Attributes.Add("onmouseover", "Tip('" & HttpUtility.JavaScriptStringEncode(linkBase) & "')")
                             End If
                             If (dc.ColumnName = "ItemIdentifier") Then
                                 ' Asterisks are dropped from the URL but kept in the link text:

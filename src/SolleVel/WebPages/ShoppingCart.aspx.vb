@@ -142,7 +142,7 @@ Namespace SolleVel.WebPages
                     Dim ItemRetailPrice As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal((CType(e.Item.FindControl("RetailItemAmount"), Label)).Text))
                     Dim priceAdjustment As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal((e.Item.Cells(7)).Text))
 
-                    If AvailableSingle <= 0 Then
+                    If (AvailableSingle <= 0 And itemUnitOption = 1) Or (AvailableSet <= 0 And itemUnitOption = 2) Or (AvailableLeft <= 0 And itemUnitOption = 3) Or (AvailableRight <= 0 And itemUnitOption = 4) Then
                         Dim strItemID As String = WebHelpers.SafeCastString(CType(e.Item.FindControl("ItemID"), Label).Text)
                         Dim returnVals As BusinessClasses.InventoryData = erp.GetInventoryData(QuantityRequested, strItemID, "")
                         LeadTimeExpectedDate = returnVals.LeadTime
@@ -239,7 +239,7 @@ Namespace SolleVel.WebPages
                     Else
                         CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Visible = False
                     End If
-                    CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).SelectedValue = CType(e.Item.FindControl("UnitOptionHold"), System.Web.UI.WebControls.Label).Text
+                    CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).SelectedIndex = CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Items.IndexOf(CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Items.FindByValue(CType(e.Item.FindControl("UnitOptionHold"), System.Web.UI.WebControls.Label).Text))
 
                 Case ListItemType.Header
 
@@ -301,7 +301,7 @@ Namespace SolleVel.WebPages
                     If WebHelpers.DebugMode Then
                         Response.Redirect("/SecureSSL/CheckoutBillingShipping.aspx")
                     Else
-                        Response.Redirect("http://www.shop.example/SecureSSL/CheckoutBillingShipping.aspx")
+                        Response.Redirect("https://www.shop.example/SecureSSL/CheckoutBillingShipping.aspx")
                     End If
                 Else
 
