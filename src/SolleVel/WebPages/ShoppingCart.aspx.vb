@@ -142,7 +142,9 @@ Namespace SolleVel.WebPages
                     Dim ItemRetailPrice As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal((CType(e.Item.FindControl("RetailItemAmount"), Label)).Text))
                     Dim priceAdjustment As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal((e.Item.Cells(7)).Text))
 
-                    If (AvailableSingle <= 0 And itemUnitOption = 1) Or (AvailableSet <= 0 And itemUnitOption = 2) Or (AvailableLeft <= 0 And itemUnitOption = 3) Or (AvailableRight <= 0 And itemUnitOption = 4) Then
+                    ' The unit the line holds (1 single, 2 set, 3 left, 4 right) has no stock.
+                    Dim UnitOutOfStock As Boolean = (AvailableSingle <= 0 And itemUnitOption = 1) Or (AvailableSet <= 0 And itemUnitOption = 2) Or (AvailableLeft <= 0 And itemUnitOption = 3) Or (AvailableRight <= 0 And itemUnitOption = 4)
+                    If UnitOutOfStock Then
                         Dim strItemID As String = WebHelpers.SafeCastString(CType(e.Item.FindControl("ItemID"), Label).Text)
                         Dim returnVals As BusinessClasses.InventoryData = erp.GetInventoryData(QuantityRequested, strItemID, "")
                         LeadTimeExpectedDate = returnVals.LeadTime
@@ -153,7 +155,7 @@ Namespace SolleVel.WebPages
                         LeadTimeMessage = ""
                     End If
 
-                    If (AvailableSingle <= 0 And itemUnitOption = 1) Or (AvailableSet <= 0 And itemUnitOption = 2) Or (AvailableLeft <= 0 And itemUnitOption = 3) Or (AvailableRight <= 0 And itemUnitOption = 4) Then 'if any qty is in stock
+                    If UnitOutOfStock Then 'if any qty is in stock
                         CType(e.Item.FindControl("imgDashRedLight"), Web.UI.WebControls.Image).Visible = True
                         CType(e.Item.FindControl("imgDashYellowLight"), Web.UI.WebControls.Image).Visible = False
                         CType(e.Item.FindControl("imgDashGreenLight"), Web.UI.WebControls.Image).Visible = False
@@ -239,7 +241,8 @@ Namespace SolleVel.WebPages
                     Else
                         CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Visible = False
                     End If
-                    CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).SelectedIndex = CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Items.IndexOf(CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList).Items.FindByValue(CType(e.Item.FindControl("UnitOptionHold"), System.Web.UI.WebControls.Label).Text))
+                    Dim unitList As System.Web.UI.WebControls.DropDownList = CType(e.Item.FindControl("UnitOption"), System.Web.UI.WebControls.DropDownList)
+                    unitList.SelectedIndex = unitList.Items.IndexOf(unitList.Items.FindByValue(CType(e.Item.FindControl("UnitOptionHold"), System.Web.UI.WebControls.Label).Text))
 
                 Case ListItemType.Header
 
