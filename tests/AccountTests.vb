@@ -45,7 +45,6 @@ Public Class AccountTests
         Return SHA1.Create().ComputeHash(Encoding.Unicode.GetBytes(password))
     End Function
 
-    ' Job 36
     <Fact>
     Public Sub SignInReturnsToThePageAskedFor()
         Dim site As New Site
@@ -66,7 +65,6 @@ Public Class AccountTests
         Assert.Equal(expected, site.Message("Message"))
     End Sub
 
-    ' Job 37
     <Fact>
     Public Sub CreateAccountOpensTheNewAccountPage()
         Dim site As New Site
@@ -75,7 +73,6 @@ Public Class AccountTests
         Assert.EndsWith("/SecureSSL/MyNewAccountDetail.aspx", site.Url)
     End Sub
 
-    ' Job 38
     <Fact>
     Public Sub NewAccountIsCreatedAndSignedIn()
         Dim userID = NewUserID()
@@ -105,7 +102,6 @@ Public Class AccountTests
         Assert.Equal("", New Customers().ReturnCustomerDetails(New Customers().ReturnCustomerID(userID, Hash("secret1"))).UserID)
     End Sub
 
-    ' Job 39
     <Fact>
     Public Sub ImportFillsTheNewAccountFromTheERP()
         Dim site As New Site
@@ -120,7 +116,6 @@ Public Class AccountTests
         Assert.Contains("<option selected=""selected"" value=""23"">Minnesota</option>", site.Html)
     End Sub
 
-    ' Jobs 40, 41
     <Theory>
     <InlineData("MyNewAccountDetail.aspx", "2", "Alberta")>
     <InlineData("MyAccountDetail.aspx", "7", "---Not Applicable---")>
@@ -132,7 +127,6 @@ Public Class AccountTests
         Assert.DoesNotContain("Alabama", states)
     End Sub
 
-    ' Job 41
     <Theory>
     <InlineData("dealer", "dealer123", "Northwind", True)>
     <InlineData("retail", "retail123", "Rita", False)>
@@ -154,7 +148,6 @@ Public Class AccountTests
         Return Click("btnSaveDetails", fields)
     End Function
 
-    ' Job 42
     <Fact>
     Public Sub SavingDetailsStoresThemAndCopiesThemIntoTheCart()
         Dim userID = NewUserID()
@@ -183,7 +176,6 @@ Public Class AccountTests
         Assert.Equal("Madison", New Customers().ReturnCustomerDetails(New Customers().ReturnCustomerID(userID, Hash("secret1"))).City)
     End Sub
 
-    ' Job 43
     <Theory>
     <InlineData("C1001", "", "Northwind", True)>
     <InlineData("C9999", "No Data Was Returned, Check The CustID Entered.", "", False)>
@@ -199,7 +191,6 @@ Public Class AccountTests
         Assert.Equal(locked, Input(site, "txtBillFirstName").Contains("disabled"))
     End Sub
 
-    ' Jobs 44, 45
     <Fact>
     Public Sub MyAccountMenuSignsOut()
         Dim site = SignedIn("retail", "retail123", "MyAccount.aspx")
@@ -212,7 +203,6 @@ Public Class AccountTests
         Assert.Contains("/SecureSSL/SignIn.aspx", site.Url)
     End Sub
 
-    ' Job 46
     <Fact>
     Public Sub ChangedPasswordSignsInAndTheOldOneNoLonger()
         Dim userID = NewUserID()
@@ -238,7 +228,6 @@ Public Class AccountTests
         Assert.EndsWith("/Default.aspx", SignedIn(userID, "secret1").Url)
     End Sub
 
-    ' Job 47
     <Fact>
     Public Sub ForgottenPasswordMailsANewPasswordThatSignsIn()
         Dim userID = NewUserID()
@@ -258,7 +247,6 @@ Public Class AccountTests
         Assert.Equal("Email Address Not Found.", site.Message("ForgottenPassword_MyError"))
     End Sub
 
-    ' Job 48
     <Fact>
     Public Sub OrderHistoryShowsStatusAndTrackingLinks()
         Dim site = SignedIn("retail", "retail123", "MyOrders.aspx")
@@ -304,7 +292,6 @@ Public Class AccountTests
         Return Site.MailsSince(since).Single(Function(m) m.Contains("PO#: " & fields(P & "txtPONumber")))
     End Function
 
-    ' Job 49
     <Fact>
     Public Sub CustomOrderFormIsMailedToTheChosenSalesperson()
         Dim mail = SubmitOrderForm("OrderCustoms.aspx", "txtBoreSize", OrderForm("ddlSalesPerson", "sales@brandhouse.example",
@@ -318,7 +305,6 @@ Public Class AccountTests
         Assert.DoesNotContain("WP-1", mail)
     End Sub
 
-    ' Job 50
     <Fact>
     Public Sub ShelfOrderFormIsMailedToTheOrderDesk()
         Dim mail = SubmitOrderForm("OrderShelfStock.aspx", "txtContactName", OrderForm("txtQty1", "2", "Type1", "radSet1",
@@ -340,7 +326,6 @@ Public Class AccountTests
         Return fields
     End Function
 
-    ' Job 51
     <Theory>
     <InlineData("", "", "Criteria Must Be Entered", "")>
     <InlineData("txtLastName", "Nobody", "No Records Found", "")>
@@ -356,7 +341,6 @@ Public Class AccountTests
         Assert.Equal(If(userID = "", 0, 1), Regex.Matches(site.Html, ">Select</a></td><td>" & If(userID = "", "", userID & "</td>")).Count)
     End Sub
 
-    ' Job 52
     <Fact>
     Public Sub ChoosingACustomerFillsTheSignInWindow()
         Dim site As New Site

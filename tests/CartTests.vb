@@ -35,7 +35,6 @@ Public Class CartTests
         Return Text.RegularExpressions.Regex.Match(html, "id=""(ctl00_ContentPlaceHolder_MyList_ctl\d+_)ItemID"">" & itemID & "<").Groups(1).Value.Replace("_", "$")
     End Function
 
-    ' Job 14
     <Fact>
     Public Sub AddingAnItemOpensTheCartWithIt()
         Dim site = Visitor()
@@ -59,7 +58,6 @@ Public Class CartTests
         Assert.Equal(0, Lines(site.CartID()).Rows.Count)
     End Sub
 
-    ' Job 15
     <Theory>
     <InlineData("save10", "Coupon Was Added To Your Cart.", 1)>
     <InlineData("FALL2019", "The Coupon Code You Entered Is Not Valid.", 0)>
@@ -73,7 +71,6 @@ Public Class CartTests
         Assert.DoesNotContain("Date Expected", html)
     End Sub
 
-    ' Job 16
     <Fact>
     Public Sub TheBulkFormAddsEachFilledRowAndListsTheFailures()
         Dim site = Visitor()
@@ -94,7 +91,6 @@ Public Class CartTests
         Assert.Contains("Products Were Added To Your Cart", html)
     End Sub
 
-    ' Job 13
     <Fact>
     Public Sub QuickAddSuggestsActivePartNumbersAndAddsTheChosenOne()
         Dim site = Visitor()
@@ -115,7 +111,6 @@ Public Class CartTests
         Assert.Equal(1, CInt(Line(site.CartID(), "PS-4030")("Quantity")))
     End Sub
 
-    ' Job 17
     <Fact>
     Public Sub TheQuoteImageShowsAQuoteAndFillsTheBuyForm()
         Dim site = Visitor()
@@ -143,7 +138,6 @@ Public Class CartTests
         Assert.Matches("\$34\.92<div style='COLOR: red; TEXT-DECORATION: line-through'>\$49\.90", html)
     End Sub
 
-    ' Jobs 18 and 19
     <Fact>
     Public Sub TheCartListsStockDatesAndTotals()
         Dim site = Visitor()
@@ -203,7 +197,6 @@ Public Class CartTests
         Assert.Equal(200101, New Customers().ReturnCustomerDetails(2).MASCustomerKey)   ' looked up once, kept
     End Sub
 
-    ' Jobs 20 and 21
     <Fact>
     Public Sub UpdateChangesQuantitiesAndUnits()
         Dim site = Visitor()
@@ -241,7 +234,6 @@ Public Class CartTests
         Assert.Equal("RA-1550L 5 P", CStr(Query("SELECT ItemID + ' ' + Quantity::text + ' ' + ItemPlacedID FROM tblLostSales WHERE CartID = @V0", site.CartID())))
     End Sub
 
-    ' Jobs 22 and 23
     <Fact>
     Public Sub CheckoutSavesTheQuantitiesAndGoesToBillingAndShipping()
         Dim site = SignedIn("retail", "retail123")
@@ -273,7 +265,7 @@ Public Class Mas500StoppedCollection
 End Class
 
 ''' <summary>
-''' Job 19: the cart while the MAS500 stand-in does not answer (it is stopped and started again).
+''' The cart while the MAS500 stand-in does not answer (it is stopped and started again).
 ''' </summary>
 <Collection("MAS500 stopped")>
 Public Class DealerPricingOutageTests

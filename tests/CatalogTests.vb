@@ -19,7 +19,6 @@ Public Class CatalogTests
         Return Regex.Match(html, "<title>\s*(.*?)\s*</title>", RegexOptions.Singleline).Groups(1).Value
     End Function
 
-    ' Job 1
     <Fact>
     Public Sub CustomAddressesOpenTheProductAndCatalogPages()
         Dim site As New Site
@@ -29,7 +28,6 @@ Public Class CatalogTests
         Assert.Contains("<h1>Page Not Found</h1>", site.GetPage("/Products/NO-SUCH-ITEM.aspx"))
     End Sub
 
-    ' Job 3
     <Fact>
     Public Sub CatalogPageShowsItsGroupsGridsAndTools()
         Dim html = New Site().GetPage("/catalogs/chevrolet-350.aspx")
@@ -95,7 +93,6 @@ Public Class CatalogTests
         Assert.DoesNotContain("ParentData", html)
     End Sub
 
-    ' Job 4
     <Fact>
     Public Sub PickingAnApplicationOpensItsCatalog()
         Dim site As New Site
@@ -109,7 +106,6 @@ Public Class CatalogTests
         Assert.Contains("<td>PS-3350</td>", site.Html)
     End Sub
 
-    ' Job 6
     <Theory>
     <InlineData("/ATV.aspx", "HondaCatalogLinks", "TRX400EX|TRX450R")>
     <InlineData("/ATV.aspx", "YamahaCatalogLinks", "YFZ450|")>
@@ -121,7 +117,6 @@ Public Class CatalogTests
         Assert.Equal(1, Regex.Matches(table, "<tr>").Count)
     End Sub
 
-    ' Job 5
     <Fact>
     Public Sub PostedRingSearchOpensPrefilledWithResults()
         Dim site As New Site
@@ -134,7 +129,6 @@ Public Class CatalogTests
         Assert.Contains("<a class='linkproduct' href='/Products/RN-4030.aspx'>RN-4030</a>", html)
     End Sub
 
-    ' Job 7
     <Fact>
     Public Sub RingSetSearchListsSetsWithTypeTooltips()
         Dim site As New Site
@@ -149,7 +143,7 @@ Public Class CatalogTests
         Assert.Contains("function Tip(", html)
     End Sub
 
-    ' Job 8, and the messages of both ring searches.
+    ' The messages of both ring searches too.
     <Theory>
     <InlineData("56", "4.03", "Top rings matching your criteria are shown below.<br>", "RT-4030")>
     <InlineData("58", "4.03", "Oil rings matching your criteria are shown below.<br>", "RO-4030")>
@@ -176,7 +170,6 @@ Public Class CatalogTests
         End If
     End Sub
 
-    ' Job 9
     <Fact>
     Public Sub PostedPinSearchOpensPrefilledWithPinsAndClips()
         Dim site As New Site
@@ -191,7 +184,6 @@ Public Class CatalogTests
         Assert.Contains("href='/Products/SL-0927.aspx'", html)
     End Sub
 
-    ' Job 10
     <Theory>
     <InlineData("0.927", "Piston pins matching your criteria are shown below.<br>", "Retaining clips matching your criteria are shown below.<br>", 1, 2)>
     <InlineData("0.866", "Piston pins matching your criteria are shown below.<br>", "No retaining clips found based on the critera entered, please adjust criteria and try searching again.", 1, 0)>
@@ -208,7 +200,6 @@ Public Class CatalogTests
         Assert.Equal(clips, Regex.Matches(html, "_repRetainingClipGrid_ctl\d+_GridRow").Count)
     End Sub
 
-    ' Job 11
     <Fact>
     Public Sub ProductPageShowsDetailsSpecsApplicationsNotesAndRelatedItems()
         Dim html = New Site().GetPage("/Products/PS-4030.aspx")
@@ -246,7 +237,6 @@ Public Class CatalogTests
         Assert.Equal(related, html.Contains("pnlRelatedItems"))
     End Sub
 
-    ' Job 12
     <Fact>
     Public Sub BuyFormAddsTheItemOrAsksForAQuote()
         Dim site As New Site

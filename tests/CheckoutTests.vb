@@ -62,7 +62,7 @@ Public Class CheckoutTests
                End Function).ToList()
     End Function
 
-    ' Jobs 24, 25, 29, 30, 31, 32, 34, 35: a whole checkout as the retail customer does it.
+    ' A whole checkout as the retail customer does it.
     <Fact>
     Public Sub RetailCustomerChecksOutFromCartToReceiptAndMails()
         Dim start = Now.AddSeconds(-1)
@@ -112,7 +112,7 @@ Public Class CheckoutTests
         Assert.DoesNotContain("pageTracker", site.Html)
     End Sub
 
-    ' Jobs 24, 27, 29, 30, 33: the dealer's locked form, a drop-ship address, the UPS ground quote and
+    ' The dealer's locked form, a drop-ship address, the UPS ground quote and
     ' payment on open account.
     <Fact>
     Public Sub DealerDropShipsAndPaysOnOpenAccount()
@@ -148,7 +148,6 @@ Public Class CheckoutTests
         Assert.Contains(OrderMails(start, order), Function(m) m.Contains("For PO#:PO-77"))
     End Sub
 
-    ' Job 25
     <Theory>
     <InlineData("txtBillEmail", "", "All items with bold text need to be entered.")>
     <InlineData("txtShipAddr1", "1 Other Street", "Billing And Shipping Information MUST Match For ALL New Online Accounts.")>
@@ -160,7 +159,7 @@ Public Class CheckoutTests
         Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
-    ' Jobs 25, 29: the form refuses a ship country above 5; a cart that holds one all the same (saved
+    ' The form refuses a ship country above 5; a cart that holds one all the same (saved
     ' from the account) gets only the international choices.
     <Fact>
     Public Sub ShippingAbroadIsRefusedAndGetsOnlyInternationalChoices()
@@ -179,7 +178,6 @@ Public Class CheckoutTests
         Assert.Matches("checked=""checked"" value=""21-0.00""|value=""21-0.00""[^>]*checked", site.Html)
     End Sub
 
-    ' Job 26
     <Theory>
     <InlineData("2", "---Select Province---", "Ontario")>
     <InlineData("1", "---Select State---", "Wisconsin")>
@@ -195,7 +193,6 @@ Public Class CheckoutTests
         Next
     End Sub
 
-    ' Job 30
     <Theory>
     <InlineData("49", "1", "chkOvernightSat chkOvernightAM", "Saturday Delivery and Early AM service cannot both be selected.")>
     <InlineData("49", "8", "chkOvernightSat", "Saturday and Early AM services are only avaliable with Overnight Shipping.")>
@@ -215,7 +212,7 @@ Public Class CheckoutTests
         Assert.Equal(2, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
-    ' Jobs 31, 34: Canada gets the ship-cost grid with the surcharge (UPS is not asked about a light cart),
+    ' Canada gets the ship-cost grid with the surcharge (UPS is not asked about a light cart),
     ' the currency note, and its provincial tax on the receipt.
     <Fact>
     Public Sub CanadianOrderShowsTheCurrencyNoteAndProvincialTax()
@@ -231,7 +228,6 @@ Public Class CheckoutTests
         Assert.DoesNotContain("lblTaxAmount", site.Html)
     End Sub
 
-    ' Jobs 31, 32
     <Fact>
     Public Sub ReviewRefusesABadCardAndATotalBelowZero()
         Dim site = AtBilling("retail", "1 GK-4000")
@@ -250,7 +246,7 @@ Public Class CheckoutTests
         Assert.DoesNotContain(P & "btnContinueCheckout", site.Html)
     End Sub
 
-    ' Jobs 24, 31: the pages send a visitor who is not signed in, or a cart not at their step, back
+    ' The pages send a visitor who is not signed in, or a cart not at their step, back
     ' to the cart with its message.
     <Theory>
     <InlineData("CheckoutBillingShipping.aspx", False, "Error Verifying User Login")>
@@ -263,7 +259,6 @@ Public Class CheckoutTests
         Assert.Contains(expected, WebUtility.UrlDecode(site.Url))
     End Sub
 
-    ' Jobs 34, 35
     <Theory>
     <InlineData("CheckoutReceipt.aspx")>
     <InlineData("CheckoutReceiptPrintable.aspx")>

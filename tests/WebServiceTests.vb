@@ -98,7 +98,6 @@ Public Class WebServiceTests
         Return ds
     End Function
 
-    ' Job 101
     <Fact>
     Public Sub OrderSearchFiltersByPONumberAndStatus()
         Dim answer = CallService("ReturnWebOrdersSearch", "poNumber", "PO-77", "orderStatusID", "1")
@@ -106,14 +105,12 @@ Public Class WebServiceTests
         Assert.Equal({"PO-7731"}, Column(Rows(answer, "Table1"), "PONumber"))
     End Sub
 
-    ' Job 102
     <Fact>
     Public Sub CouponSearchFindsTheCouponsACustomersOrdersUsed()
         Dim answer = CallService("ReturnCouponSearch", "calmeroUserID", "retail", "issuedFromDate", "3/1/2026", "issuedToDate", "3/31/2026")
         Assert.Equal({"SPRING25"}, Column(Rows(answer, "Table1"), "CouponID"))
     End Sub
 
-    ' Job 103
     <Fact>
     Public Sub CouponDetailsComeWithTheOrdersThatUsedIt()
         Dim answer = CallService("ReturnCouponDetails", "couponID", "SPRING25")
@@ -121,7 +118,6 @@ Public Class WebServiceTests
         Assert.Equal({"2002", "2004"}, Column(Rows(answer, "tblCouponOrders"), "OrderID"))
     End Sub
 
-    ' Job 104
     <Fact>
     Public Sub InsertCouponsIssuesThatManyCodes()
         Dim name = "Batch " & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -131,7 +127,6 @@ Public Class WebServiceTests
                                    "AND CouponStatusID = 1 AND IssueDate = '2026-12-01' AND ExpirationDate = '2027-01-31'", name)))
     End Sub
 
-    ' Job 105
     <Fact>
     Public Sub DeleteCouponsRemovesIt()
         Dim code = NewCoupon()
@@ -139,7 +134,6 @@ Public Class WebServiceTests
         Assert.Equal(0, CInt(Query("SELECT count(*) FROM tblCoupons WHERE CouponID = @V0", code)))
     End Sub
 
-    ' Job 106
     <Fact>
     Public Sub UpdateCouponsRewritesIt()
         Dim code = NewCoupon()
@@ -149,7 +143,6 @@ Public Class WebServiceTests
                      "CouponAmount || '|' || ExpirationDate::date FROM tblCoupons WHERE CouponID = @V0", code)))
     End Sub
 
-    ' Job 107
     <Fact>
     Public Sub ProcessingOrdersAreTheOnesTheErpHasTaken()
         Dim ids = Column(Rows(CallService("ReturnProcessingWebOrders"), "Table1"), "OrderID")
@@ -158,7 +151,6 @@ Public Class WebServiceTests
         Assert.DoesNotContain("2004", ids)
     End Sub
 
-    ' Job 108
     <Fact>
     Public Sub PendingOrdersComeWithTheirLines()
         Dim answer = CallService("ReturnPendingWebOrdersDS")
@@ -168,7 +160,6 @@ Public Class WebServiceTests
         Assert.Equal({"PS-4030", "GK-4000"}, Column(Rows(answer, "tblOrderItems").Where(Function(r) CStr(r.Element("OrderID")) = "2001").ToList(), "ItemID"))
     End Sub
 
-    ' Job 109
     <Fact>
     Public Sub OrderDetailsGiveTheOrderHeader()
         Dim cart = CallService("ReturnWebOrderDetails", "orderID", "2001").Elements().First()
@@ -179,7 +170,6 @@ Public Class WebServiceTests
         Assert.Equal(921.55D, CDec(cart.Element(ws + "GrandTotal")))
     End Sub
 
-    ' Job 110
     <Fact>
     Public Sub OrderItemsGiveTheLines()
         Dim lines = Rows(CallService("ReturnWebOrderItems", "orderID", "2002"), "Table1")
@@ -188,7 +178,6 @@ Public Class WebServiceTests
         Assert.Equal({"37.0000", "-25.0000"}, Column(lines, "ExtendedAmount"))
     End Sub
 
-    ' Job 111
     <Fact>
     Public Sub ErpOrderDetailsGiveTheErpView()
         Dim row = Rows(CallService("ReturnERPOrderDetails", "orderID", "2003"), "Table1").Single()
@@ -197,7 +186,7 @@ Public Class WebServiceTests
         Assert.Equal("UPSGND", CStr(row.Element("ShipmentMethodCode")))
     End Sub
 
-    ' Job 112: the mail goes when the order is shipped (3) and had no tracking number before the update.
+    ' The mail goes when the order is shipped (3) and had no tracking number before the update.
     <Theory>
     <InlineData(3, "", 1, "A tracking number was not available")>
     <InlineData(3, "1Z999AA10123456817", 1, "InquiryNumber=1Z999AA10123456817")>
@@ -216,7 +205,6 @@ Public Class WebServiceTests
         If mails > 0 Then Assert.Contains(text, sent(0))
     End Sub
 
-    ' Job 113
     <Fact>
     Public Sub UpdatePendingMarksTheListedOrdersAsTaken()
         Dim first = NewOrder(Nothing), second = NewOrder(Nothing), other = NewOrder(Nothing)
@@ -228,7 +216,7 @@ Public Class WebServiceTests
         Assert.Equal("", CStr(Query("SELECT ERPOrderID FROM tblOrders WHERE OrderID = @V0", first)))
     End Sub
 
-    ' Job 114: both orders are closed, only the one with SendEmail "Y" is mailed (to the bill and the ship address).
+    ' Both orders are closed, only the one with SendEmail "Y" is mailed (to the bill and the ship address).
     <Fact>
     Public Sub ClosedOrdersGetTrackingShipDateStatusAndTheirMails()
         Dim mailedErp = NewErpID(), quietErp = NewErpID()
@@ -246,7 +234,6 @@ Public Class WebServiceTests
         Assert.Empty(ShipmentMails(since, quiet))
     End Sub
 
-    ' Job 115
     <Theory>
     <InlineData("rita@racer.example", True)>
     <InlineData("not an address", False)>
