@@ -242,7 +242,7 @@ Public Class CartTests
         site.PostBack(Click("CheckoutBtn", site.Form(Row(site.Html, "GK-4000") & "Quantity", "3")))
         Assert.Contains("CheckoutBillingShipping.aspx", Net.WebUtility.UrlDecode(site.Url))
         Dim cartID = site.CartID()
-        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(cartID))
+        Assert.Equal(SolleVel.BaseClasses.Common.CheckoutSteps.BillingShippingInfo, New ShoppingCart().ReturnCartCheckoutStepID(cartID))
         Assert.Equal(3, CInt(Line(cartID, "GK-4000")("Quantity")))
     End Sub
 

@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Catalog pages, ring and pin searches and product pages (jobs 1, 3-12), over HTTP on the seed data.
+''' Catalog pages, ring and pin searches and product pages, over HTTP on the seed data.
 ''' </summary>
 Public Class CatalogTests
 
@@ -56,8 +56,8 @@ Public Class CatalogTests
     <InlineData(4, "repPorscheGrid", "<td>PO-3937</td><td>3.937</td><td>3.000</td>")>
     <InlineData(5, "repSportCompactGrid", "PS-3189</a></td><td>3.189</td><td>3.03</td><td>5.43</td><td>1.22</td><td>8.460</td>")>
     <InlineData(6, "repPowersportsGrid", "PS-3780</a></td><td>3.780</td><td>2.450</td><td>12.0:1</td>")>
-    Public Sub EachGridTypeShowsItsGrid(catalogID As Integer, grid As String, row As String)
-        Dim html = New Site().GetPage("/DisplayCatalog.aspx?CatalogID=" & If(catalogID = 6, 8, catalogID))
+    Public Sub EachGridTypeShowsItsGrid(gridType As Integer, grid As String, row As String)
+        Dim html = New Site().GetPage("/DisplayCatalog.aspx?CatalogID=" & If(gridType = 6, 8, gridType))
         Assert.Contains("_" & grid & "_ctl01_GridRow", html)
         Assert.Equal(1, Regex.Matches(html, "_ctl01_GridRow""").Count)
         Assert.Contains(row, html)

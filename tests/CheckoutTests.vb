@@ -156,7 +156,7 @@ Public Class CheckoutTests
         ContinueCheckout(site, field, value)
         Assert.Contains("/SecureSSL/CheckoutBillingShipping.aspx", site.Url)
         Assert.Contains(expected, site.Message())
-        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
+        Assert.Equal(SolleVel.BaseClasses.Common.CheckoutSteps.BillingShippingInfo, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
     ' The form refuses a ship country above 5; a cart that holds one all the same (saved
@@ -167,7 +167,7 @@ Public Class CheckoutTests
         Pick(site, "ddlBillCountryID", "6")
         ContinueCheckout(site)
         Assert.Contains("International shipping cannot be processed from the website.", site.Message())
-        Assert.Equal(1, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
+        Assert.Equal(SolleVel.BaseClasses.Common.CheckoutSteps.BillingShippingInfo, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
 
         site.GetPage("/SecureSSL/CheckoutBillingShipping.aspx")
         ContinueCheckout(site)
@@ -209,7 +209,7 @@ Public Class CheckoutTests
         ContinueCheckout(site, changes.ToArray())
         Assert.Contains("/SecureSSL/CheckoutShippingOptions.aspx", site.Url)
         Assert.Contains(expected, site.Message())
-        Assert.Equal(2, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
+        Assert.Equal(SolleVel.BaseClasses.Common.CheckoutSteps.Shipping, New ShoppingCart().ReturnCartCheckoutStepID(site.CartID()))
     End Sub
 
     ' Canada gets the ship-cost grid with the surcharge (UPS is not asked about a light cart),

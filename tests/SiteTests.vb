@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' The site starts: static pages, the Default.2 redirect, the error log and the not-found page.
+''' The site starts: static pages, the Default3 redirect, the error log and the not-found page.
 ''' </summary>
 Public Class SiteTests
 
@@ -34,8 +34,8 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub DefaultTwoRedirectsToTheBlogArticle()
-        Dim request = CType(Net.WebRequest.Create(Site.Root & "/Default.2.aspx"), Net.HttpWebRequest)
+    Public Sub DefaultThreeRedirectsToTheBlogArticle()
+        Dim request = CType(Net.WebRequest.Create(Site.Root & "/Default3.aspx"), Net.HttpWebRequest)
         request.AllowAutoRedirect = False
         Using response = CType(request.GetResponse(), Net.HttpWebResponse)
             Assert.Equal(302, CInt(response.StatusCode))
