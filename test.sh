@@ -2,7 +2,6 @@
 # The README's test command: builds everything, starts the site with all it needs, runs the
 # tests under Mono, prints "N passed, N failed" and stops the site.
 cd "$(dirname "$0")"
-root=$(pwd)
 dotnet build tests/ZenmeVo.Tests.vbproj -v q -nologo || exit 1
 start/start.sh || exit 1
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')

@@ -14,7 +14,7 @@ dotnet build src -nologo -v q > $log/build.log || { cat $log/build.log; exit 1; 
 for project in stubs/*/*.vbproj; do
     dotnet build "$project" -c Release -nologo -v q >> $log/build.log || echo "$project: build failed (see $log/build.log)"
 done
-if [ -f db/load.sh ]; then bash db/load.sh; else echo "db/load.sh not there: no database loaded"; fi
+bash db/load.sh
 
 sqlserver=stubs/SqlServer/bin/Release/net10.0/SqlServer.dll
 if [ -f $sqlserver ]; then
@@ -35,8 +35,7 @@ type="string">pmiws-local</value>
 </values>
 XML
 
-applications=/:$root/src/
-for stub in PMIWS UPS; do [ -d stubs/$stub ] && applications=$applications,/$stub:$root/stubs/$stub/; done
+applications=/:$root/src/,/PMIWS:$root/stubs/PMIWS/,/UPS:$root/stubs/UPS/
 cd src   # the key file paths in Web.config are relative to it
 PATH=$root/stubs:$PATH MONO_IOMAP=all setsid fastcgi-mono-server4 /applications=$applications \
     /socket=tcp:127.0.0.1:9000 > $log/fastcgi.log 2>&1 < /dev/null & echo $! > $log/fastcgi.pid

@@ -434,7 +434,7 @@ Public Class Session
             Case TypeCode.Double, TypeCode.Single : Return New Column With {.Type = &H6D, .Size = 8}
             Case TypeCode.DateTime : Return New Column With {.Type = &H6F, .Size = 8}
             Case TypeCode.Decimal
-                Dim scale As Integer = If(declaredScale, values.Select(Function(value) CInt((Decimal.GetBits(CDec(value))(3) >> 16) And &HFF)).DefaultIfEmpty(0).Max())
+                Dim scale As Integer = If(declaredScale, values.Select(Function(value) (Decimal.GetBits(CDec(value))(3) >> 16) And &HFF).DefaultIfEmpty(0).Max())
                 Dim digits As Integer = values.Select(Function(value) Math.Truncate(Math.Abs(CDec(value))).ToString(CultureInfo.InvariantCulture).Length).DefaultIfEmpty(1).Max()
                 Return New Column With {.Type = &H6A, .Size = 17, .Scale = Math.Min(scale, 38 - digits)}
         End Select
