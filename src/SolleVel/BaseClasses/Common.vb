@@ -407,7 +407,7 @@ Namespace SolleVel.BaseClasses
             Get
                 If (DebugMode = True) Then
 
-                    Return "http://" & Me.SafeCastString(HttpContext.Current.Request.ServerVariables("SERVER_NAME")) & "/JE_Web"
+                    Return "http://" & HttpContext.Current.Request.ServerVariables("SERVER_NAME") & "/JE_Web"
 
                 End If
 
@@ -672,9 +672,9 @@ Namespace SolleVel.BaseClasses
                 ' OpenSubKey returns Nothing when the key is absent, so GetValue then throws. A
                 ' missing value yields Nothing. The process needs read access to this key under
                 ' HKEY_LOCAL_MACHINE.
-                Using UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
+                Using registryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
 
-                    Return CStr(UIKey.GetValue("PMIWebServiceUN"))
+                    Return CStr(registryKey.GetValue("PMIWebServiceUN"))
                 End Using
             Catch ex As Exception
                 Throw ex
@@ -683,9 +683,9 @@ Namespace SolleVel.BaseClasses
 
         Public Function ReturnPMIWebServicePW() As String
             Try
-                Using UIKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
+                Using registryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\JE_Web", False)
 
-                    Return CStr(UIKey.GetValue("PMIWebServicePW"))
+                    Return CStr(registryKey.GetValue("PMIWebServicePW"))
                 End Using
             Catch ex As Exception
                 Throw ex

@@ -176,21 +176,21 @@ Namespace SolleVel.BaseClasses
             ' parent row, or Relations.Add throws. Relation names must be distinct.
             CreateConnection()
 
-            Dim dataTable As New DataSet
+            Dim dataSet As New DataSet
 
             'create a data adapter to get the parent
             Dim parentAdapter As New SqlDataAdapter(parentSql, connection)
-            parentAdapter.Fill(dataTable, parentTable)
+            parentAdapter.Fill(dataSet, parentTable)
 
             'create a data adapter to get the children
             Dim childAdapter As New SqlDataAdapter(childSql, connection)
-            childAdapter.Fill(dataTable, childTable)
+            childAdapter.Fill(dataSet, childTable)
 
             'relate the tables
-            dataTable.Relations.Add(relationship, dataTable.Tables(parentTable).Columns(commonColumn), dataTable.Tables(childTable).Columns(commonColumn))
+            dataSet.Relations.Add(relationship, dataSet.Tables(parentTable).Columns(commonColumn), dataSet.Tables(childTable).Columns(commonColumn))
 
             connection.Close()
-            Return dataTable
+            Return dataSet
 
 
         End Function
@@ -202,30 +202,30 @@ Namespace SolleVel.BaseClasses
             ' uniqueness and matching rules apply to each relation.
             CreateConnection()
 
-            Dim dataTable As New DataSet
+            Dim dataSet As New DataSet
 
             'create a data adapter to get the parent
             Dim parentAdapter As New SqlDataAdapter(parentSql, connection)
-            parentAdapter.Fill(dataTable, parentTable)
+            parentAdapter.Fill(dataSet, parentTable)
 
             'create a data adapter to get the children
             Dim childAdapter As New SqlDataAdapter(childSql, connection)
-            childAdapter.Fill(dataTable, childTable)
+            childAdapter.Fill(dataSet, childTable)
             Dim childAdapter2 As New SqlDataAdapter(childSql2, connection)
-            childAdapter2.Fill(dataTable, childTable2)
+            childAdapter2.Fill(dataSet, childTable2)
             Dim childAdapter3 As New SqlDataAdapter(childSql3, connection)
-            childAdapter3.Fill(dataTable, childTable3)
+            childAdapter3.Fill(dataSet, childTable3)
             Dim childAdapter4 As New SqlDataAdapter(childSql4, connection)
-            childAdapter4.Fill(dataTable, childTable4)
+            childAdapter4.Fill(dataSet, childTable4)
 
             'relate the tables
-            dataTable.Relations.Add(relationship, dataTable.Tables(parentTable).Columns(commonColumn), dataTable.Tables(childTable).Columns(commonColumn))
-            dataTable.Relations.Add(relationship2, dataTable.Tables(parentTable).Columns(commonColumn), dataTable.Tables(childTable2).Columns(commonColumn))
-            dataTable.Relations.Add(relationship3, dataTable.Tables(parentTable).Columns(commonColumn), dataTable.Tables(childTable3).Columns(commonColumn))
-            dataTable.Relations.Add(relationship4, dataTable.Tables(parentTable).Columns(commonColumn), dataTable.Tables(childTable4).Columns(commonColumn))
+            dataSet.Relations.Add(relationship, dataSet.Tables(parentTable).Columns(commonColumn), dataSet.Tables(childTable).Columns(commonColumn))
+            dataSet.Relations.Add(relationship2, dataSet.Tables(parentTable).Columns(commonColumn), dataSet.Tables(childTable2).Columns(commonColumn))
+            dataSet.Relations.Add(relationship3, dataSet.Tables(parentTable).Columns(commonColumn), dataSet.Tables(childTable3).Columns(commonColumn))
+            dataSet.Relations.Add(relationship4, dataSet.Tables(parentTable).Columns(commonColumn), dataSet.Tables(childTable4).Columns(commonColumn))
 
             connection.Close()
-            Return dataTable
+            Return dataSet
 
 
         End Function
@@ -310,8 +310,7 @@ Namespace SolleVel.BaseClasses
         ''' </summary>
         Private Sub CreateConnection()
             'Creates and returns a Data Connection
-            Dim aConString As String = WebHelpers.ConnectionString
-            connection = New SqlConnection(aConString)
+            connection = New SqlConnection(WebHelpers.ConnectionString)
         End Sub
         'Opens the connection and returns a reader over the command's results
         Private Function GetReader() As SqlDataReader
@@ -356,9 +355,9 @@ Namespace SolleVel.BaseClasses
         ''' <summary>
         ''' Custom function created to return a single Output value from a stored procedure
         ''' </summary>
-        Private Function GetSingleOutputParam(ByVal rv As String) As String
-            command.Parameters.Add(rv, SqlDbType.VarChar)
-            command.Parameters(rv).Direction = ParameterDirection.Output
+        Private Function GetSingleOutputParam(ByVal parameterName As String) As String
+            command.Parameters.Add(parameterName, SqlDbType.VarChar)
+            command.Parameters(parameterName).Direction = ParameterDirection.Output
 
             connection.Open()
             Try
@@ -366,7 +365,7 @@ Namespace SolleVel.BaseClasses
             Finally
                 connection.Close()
             End Try
-            Return CStr(command.Parameters(rv).Value)
+            Return CStr(command.Parameters(parameterName).Value)
         End Function
 
         'Gets the first value returned by a stored procedure

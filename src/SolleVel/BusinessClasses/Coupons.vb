@@ -40,7 +40,7 @@ Public Class Coupons
             Dim sqlProcParent As String = "Exec spwcAdminCouponsReturnCouponDetails @CouponID = '" & Replace(couponID, "'", "''") & "'"
             Dim sqlProcChild As String = "Exec spwcAdminCouponsReturnCouponOrders @CouponID = '" & Replace(couponID, "'", "''") & "'"
 
-            Return GetNestedData("tblCoupons", sqlProcParent, "tblCouponOrders", sqlProcChild, "CouponID", "NestedData")
+            Return GetNestedData("tblCoupons", sqlProcParent, "tblCouponOrders", sqlProcChild, "CouponID", BaseClasses.Common.NestedData)
         Catch ex As Exception
             Throw ex
         End Try

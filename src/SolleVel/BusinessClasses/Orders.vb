@@ -139,7 +139,7 @@ Public Class Orders
             Dim ChildTable As String = "tblOrderItems"
             Dim ChildSelect As String = "Exec spwcOrderReturnPendingOrdersChild"
             Dim KeyColumn As String = "OrderID"
-            Return GetNestedData(ParentTable, ParentSelect, ChildTable, ChildSelect, KeyColumn, "NestedData")
+            Return GetNestedData(ParentTable, ParentSelect, ChildTable, ChildSelect, KeyColumn, Common.NestedData)
         Catch ex As Exception
             Throw ex
         End Try
@@ -157,9 +157,9 @@ Public Class Orders
     Public Sub UpdateERPOrderInfo(ByVal orderID As Integer, ByVal orderStatusID As Integer, ByVal shipTrackingNumber As String, ByVal erpOrderID As String, ByVal erpCustomerID As String)
         Try
             ' The order is read before the update, so the check below sees its earlier tracking number
-            Dim browser As New Orders
+            Dim myOrders As New Orders
             Dim oCart As ShoppingCart.CartDetails
-            oCart = browser.ReturnOrderDetails(orderID)
+            oCart = myOrders.ReturnOrderDetails(orderID)
 
             CreateCommand("spwcOrderUpdateERPOrderInfo")
             AddParameter("OrderID", orderID)
@@ -212,9 +212,9 @@ Public Class Orders
         Dim sEmailBody As String = ""
 
         Try
-            Dim browser As New Orders
+            Dim myOrders As New Orders
             Dim oCart As ShoppingCart.CartDetails
-            oCart = browser.ReturnOrderDetails(orderID)
+            oCart = myOrders.ReturnOrderDetails(orderID)
 
             ' Determine type of tracking number being sent and create tracking link for email
             If InStr(trackingNumber, "1Z") > 0 Then
@@ -244,7 +244,7 @@ Public Class Orders
             Dim sEmailSubjectExtension As String
 
             If oCart.PONumber.Length > 0 Then
-                sEmailSubjectExtension = orderID.ToString & " And PO#:" & WebHelpers.SafeCastString(oCart.PONumber)
+                sEmailSubjectExtension = orderID.ToString & " And PO#:" & oCart.PONumber
             Else
                 sEmailSubjectExtension = orderID.ToString
             End If
@@ -346,11 +346,9 @@ Public Class Orders
                 Dim lArrayNums(Len(ccNumber)) As Integer
                 Dim x As Integer
                 Dim y As Integer
-                Dim lTmp As Integer
 
                 For y = Len(ccNumber) - 1 To 1 Step -2
-                    lTmp = Mid(ccNumber, y, 1) * 2
-                    lArrayNums(y) = lTmp
+                    lArrayNums(y) = Mid(ccNumber, y, 1) * 2
                 Next y
 
                 Dim lTotal As Integer

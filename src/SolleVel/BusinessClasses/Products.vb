@@ -87,7 +87,7 @@ Namespace SolleVel.BusinessClasses
                                  sqlProcParent,
                                  "tblProductAttributes",
                                  sqlProcChild,
-                                 "ItemID", "NestedData")
+                                 "ItemID", BaseClasses.Common.NestedData)
         End Function
 
         Public Function ReturnProductList() As DataSet
@@ -139,7 +139,7 @@ Namespace SolleVel.BusinessClasses
 
             ' The relation names follow the child tables in order: NestedData for attributes, then
             ' ApplicationData, ImptNotesData and BOMItemData.
-            Return GetNestedData("tblProducts", spwcParentProductDetail, "tblProductAttributes", spwcProductDetail, "tblProductApplications", spwcProductApplications, "tblProductNotes", spwcProductImptNotes, "tblProductBOMItems", spwcProductBOMItems, "ItemID", "NestedData", "ApplicationData", "ImptNotesData", "BOMItemData")
+            Return GetNestedData("tblProducts", spwcParentProductDetail, "tblProductAttributes", spwcProductDetail, "tblProductApplications", spwcProductApplications, "tblProductNotes", spwcProductImptNotes, "tblProductBOMItems", spwcProductBOMItems, "ItemID", BaseClasses.Common.NestedData, "ApplicationData", "ImptNotesData", "BOMItemData")
         End Function
 
         ''' <summary>
@@ -162,7 +162,7 @@ Namespace SolleVel.BusinessClasses
                                             appID & ""
             Dim spwcProductBOMItems As String = "Exec spwcProductsReturnProductBOMItems @ItemIdentifier = '" & _
                                             Replace(itemID, "'", "''") & "'"
-            Return GetNestedData("tblProducts", spwcParentProductDetail, "tblProductAttributes", spwcProductDetail, "tblProductAttributes_2", spwcProductAddlSpecs, "tblProductNotes", spwcProductImptNotes, "tblProductBOMItems", spwcProductBOMItems, "ItemID", "NestedData", "AddlSpecsData", "ImptNotesData", "BOMItemData")
+            Return GetNestedData("tblProducts", spwcParentProductDetail, "tblProductAttributes", spwcProductDetail, "tblProductAttributes_2", spwcProductAddlSpecs, "tblProductNotes", spwcProductImptNotes, "tblProductBOMItems", spwcProductBOMItems, "ItemID", BaseClasses.Common.NestedData, "AddlSpecsData", "ImptNotesData", "BOMItemData")
         End Function
 
         ''' <summary>
@@ -193,7 +193,7 @@ Namespace SolleVel.BusinessClasses
                                                    ByVal modelYear As Integer,
                                                    ByVal modelID As Integer) As DataSet
             Dim rows() As DataRow
-            Dim rows2() As DataRow
+            Dim childRows() As DataRow
             Dim dsAll As New DataSet()
             Dim dsResults As New DataSet()
             Try
@@ -233,8 +233,8 @@ Namespace SolleVel.BusinessClasses
                     dsAll.Tables(0).ImportRow(dr)
                     ' The source row still belongs to dsResults, so its children come from the
                     ' relItemAttr relation there, not from dsAll.
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(6).ImportRow(r)
 
                     Next
@@ -252,8 +252,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(1).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(7).ImportRow(r)
 
                     Next
@@ -267,8 +267,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(2).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(8).ImportRow(r)
 
                     Next
@@ -282,8 +282,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(3).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(9).ImportRow(r)
 
                     Next
@@ -297,8 +297,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(4).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(10).ImportRow(r)
 
                     Next
@@ -312,8 +312,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(5).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(11).ImportRow(r)
 
                     Next
@@ -335,7 +335,7 @@ Namespace SolleVel.BusinessClasses
                                                      ByVal modelYear As Integer,
                                                      ByVal modelID As Integer) As DataSet
             Dim rows() As DataRow
-            Dim rows2() As DataRow
+            Dim childRows() As DataRow
             Dim dsAll As New DataSet()
             Dim dsResults As New DataSet()
             Try
@@ -359,8 +359,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(0).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(3).ImportRow(r)
 
                     Next
@@ -377,8 +377,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(1).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(4).ImportRow(r)
 
                     Next
@@ -392,8 +392,8 @@ Namespace SolleVel.BusinessClasses
 
                 For Each dr As DataRow In rows
                     dsAll.Tables(2).ImportRow(dr)
-                    rows2 = dr.GetChildRows("relItemAttr")
-                    For Each r As DataRow In rows2
+                    childRows = dr.GetChildRows("relItemAttr")
+                    For Each r As DataRow In childRows
                         dsAll.Tables(5).ImportRow(r)
 
                     Next

@@ -137,21 +137,21 @@ Public Class Shipping
             If IsNumeric(shipToPostalCode.Replace("-", "")) Then
                 ' ShipSurchargePct is applied as a multiplier, so a 20.00 rate with a value of
                 ' 1.10 gives 22.00.
-                objShipPrices.UPSGrnd = WebHelpers.SafeCastDecimal(objRateResponse("03")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPS3Day = WebHelpers.SafeCastDecimal(objRateResponse("12")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPS2Day = WebHelpers.SafeCastDecimal(objRateResponse("02")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPSNextDay = WebHelpers.SafeCastDecimal(objRateResponse("13")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPSGrnd = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSGrnd)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPS3Day = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPS3Day)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPS2Day = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPS2Day)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPSNextDay = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSNextDay)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
             Else
-                objShipPrices.UPSGrnd = WebHelpers.SafeCastDecimal(objRateResponse("11")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPS3Day = WebHelpers.SafeCastDecimal(objRateResponse("02")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPS2Day = WebHelpers.SafeCastDecimal(objRateResponse("13")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-                objShipPrices.UPSNextDay = WebHelpers.SafeCastDecimal(objRateResponse("01")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPSGrnd = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSGrndCN)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPS3Day = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPS3DayCN)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPS2Day = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPS2DayCN)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+                objShipPrices.UPSNextDay = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSNextDayCN)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
             End If
 
             ' Expedite and Express use the same codes for both countries. ReturnTotalShipQuote
             ' does not add grid costs to them or round them.
-            objShipPrices.UPSExpedite = WebHelpers.SafeCastDecimal(objRateResponse("08")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
-            objShipPrices.UPSExpress = WebHelpers.SafeCastDecimal(objRateResponse("07")) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+            objShipPrices.UPSExpedite = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSExpedite)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
+            objShipPrices.UPSExpress = WebHelpers.SafeCastDecimal(objRateResponse(BaseClasses.Common.UPSShipMethods.UPSExpress)) * WebHelpers.SafeCastDecimal(WebHelpers.ShipSurchargePct)
 
             objShipPrices.UPSErrorCode = WebHelpers.SafeCastString(ErrorCode)
             objShipPrices.UPSErrorDesc = WebHelpers.SafeCastString(ErrorDesc)
@@ -183,7 +183,7 @@ Public Class Shipping
             Dim drRow As DataRow
             Dim drItem As DataRow
             Dim decRtqItemTotalWeight As Decimal
-            Dim decRtqItemMinWeight As Decimal = 50
+            Dim decRtqPackageMaxWeight As Decimal = 50
             Dim decRtqItemTotalPrice As Decimal
             Dim objShipPrices As New ShipPrices
             Dim ignoreUPSPricing As Boolean
@@ -243,16 +243,16 @@ Public Class Shipping
                     ' 120 lbs gives 50, 50 and 20. A remainder under 1 lb is sent as 1 lb, so 0.4
                     ' lbs becomes one 1 lb package.
                     While decRtqItemCalcWeight > 0
-                        If decRtqItemCalcWeight >= decRtqItemMinWeight Then
+                        If decRtqItemCalcWeight >= decRtqPackageMaxWeight Then
                             drRow = dtRtqItems.NewRow
                             drRow("ItemID") = "XXXXXX"
                             ' Every package row carries the price of the whole cart, not a
                             ' per-package share. CreateUPSRequest only reads ShipWeight.
                             drRow("ItemPrice") = decRtqItemTotalPrice
                             drRow("Quantity") = 1
-                            drRow("ShipWeight") = decRtqItemMinWeight
+                            drRow("ShipWeight") = decRtqPackageMaxWeight
                             dtRtqItems.Rows.Add(drRow)
-                            decRtqItemCalcWeight = decRtqItemCalcWeight - decRtqItemMinWeight
+                            decRtqItemCalcWeight = decRtqItemCalcWeight - decRtqPackageMaxWeight
                         Else
                             drRow = dtRtqItems.NewRow
                             drRow("ItemID") = "XXXXXX"
@@ -373,10 +373,9 @@ Public Class Shipping
     ''' </summary>
     Public Sub LogUPSError(ByVal message As String)
         Try
-            Dim CurrentCommon = New BaseClasses.Common
             Dim strFilePath As String = HttpContext.Current.Server.MapPath("/ErrorLog/ErrorLog.txt")
             Dim name As String = HttpContext.Current.User.Identity.Name
-            Dim cartid As Integer = CurrentCommon.ReturnCartIdFromCookie(True)
+            Dim cartid As Integer = WebHelpers.ReturnCartIdFromCookie(True)
             Dim sw As StreamWriter = File.AppendText(strFilePath)
             sw.WriteLine("------ERROR Start------------------------------------------------------------------")
             sw.WriteLine("DATE:" & Now)

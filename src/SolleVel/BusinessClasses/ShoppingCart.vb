@@ -308,8 +308,8 @@ Namespace SolleVel.BusinessClasses
                 ' the last name.
                 Me.AddParameter("BillFirstName", Left(billCompany, InStr(billCompany, " ")).Trim)
                 Me.AddParameter("BillLastName", Right(billCompany, billCompany.Length - InStr(billCompany, " ")).Trim)
-                Me.AddParameter("BillAddressLine1", Me.WebHelpers.SafeCastString(Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine1"))).Trim)
-                Me.AddParameter("BillAddressLine2", Me.WebHelpers.SafeCastString(Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine2")).Trim & " " & _
+                Me.AddParameter("BillAddressLine1", Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine1")).Trim)
+                Me.AddParameter("BillAddressLine2", (Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine2")).Trim & " " & _
                                 Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine3")).Trim & " " & _
                                 Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine4")).Trim & " " & _
                                 Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltBillAddrLine5"))).Trim)
@@ -330,8 +330,8 @@ Namespace SolleVel.BusinessClasses
                     Me.AddParameter("ShipEmail", email)
                     Me.AddParameter("ShipFirstName", Left(shipCompany, InStr(shipCompany, " ")).Trim)
                     Me.AddParameter("ShipLastName", Right(shipCompany, shipCompany.Length - InStr(shipCompany, " ")).Trim)
-                    Me.AddParameter("ShipAddressLine1", Me.WebHelpers.SafeCastString(Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine1"))).Trim)
-                    Me.AddParameter("ShipAddressLine2", Me.WebHelpers.SafeCastString(Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine2")).Trim & " " & _
+                    Me.AddParameter("ShipAddressLine1", Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine1")).Trim)
+                    Me.AddParameter("ShipAddressLine2", (Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine2")).Trim & " " & _
                         Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine3")).Trim & " " & _
                         Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine4")).Trim & " " & _
                         Me.WebHelpers.SafeCastString(dsShipToInfo.Tables(0).Rows(0)("dfltShipAddrLine5"))).Trim)
@@ -551,7 +551,7 @@ Namespace SolleVel.BusinessClasses
                     For Each dr As DataRow In dsCartItems.Tables(0).Rows
                         myMASItemKey = 0
                         myUnitMeasKey = 0
-                        dsPriceInfo = wsMasterService.GetItemInfo(WebHelpers.SafeCastString(myMas500User), WebHelpers.SafeCastString(dr("ItemID")).Trim, myMASPriceClass, WebHelpers.SafeCastInteger(dr("Quantity")))
+                        dsPriceInfo = wsMasterService.GetItemInfo(myMas500User, WebHelpers.SafeCastString(dr("ItemID")).Trim, myMASPriceClass, WebHelpers.SafeCastInteger(dr("Quantity")))
 
                         If dsPriceInfo.Tables("ItemInfo").Rows.Count > 0 Then
                             myUnitMeasKey = Convert.ToInt32(dsPriceInfo.Tables("ItemInfo").Rows(0)("SalesUnitMeasKey"))
@@ -559,7 +559,7 @@ Namespace SolleVel.BusinessClasses
                         End If
 
                         myUnitPrice = wsMasterService.ReturnObvoRiaPricingCalcs(myMASPriceClass, myMASItemKey, myMASCustomerKey, _
-                                                                                  WebHelpers.SafeCastInteger(myUnitMeasKey), WebHelpers.SafeCastInteger(dr("Quantity")), _
+                                                                                  myUnitMeasKey, WebHelpers.SafeCastInteger(dr("Quantity")), _
                                                                                   myMas500User, mySystemDate, myMasPriceCode)
 
                         ' A price is written only when it is positive and the price code is 0. Any
