@@ -84,20 +84,19 @@ Namespace SolleVel.WebPages
             Dim script As String = ""
             Dim sUserID As String
             Dim detail As Customers.CustomerDetails
-            Dim NewCustomer As Customers
+            Dim oCust As Customers
             Dim customerId As Integer
-            Dim resScript As String
 
             Try
 
-                'Create a new customer
-                NewCustomer = New Customers()
+                'Create the customers business object
+                oCust = New Customers()
 
                 'Access the customer ID
                 customerId = WebHelpers.SafeCastInteger(Me.dgFindUsers.DataKeys(e.Item.ItemIndex))
 
                 'Find customer row with ID
-                detail = NewCustomer.ReturnCustomerDetails(customerId)
+                detail = oCust.ReturnCustomerDetails(customerId)
 
                 sUserID = detail.UserID
 
@@ -109,8 +108,7 @@ Namespace SolleVel.WebPages
 
                 ' These are the parent page's rendered client ID and control name, so renaming or
                 ' moving those controls breaks this script without any server error.
-                resScript = "  window.opener.aspnetForm.ctl00_ContentPlaceHolder_userid.value = '" & sUserID & "';"
-                script = script + resScript
+                script = script + "  window.opener.aspnetForm.ctl00_ContentPlaceHolder_userid.value = '" & sUserID & "';"
 
                 script = script + "  window.opener.aspnetForm.ctl00$ContentPlaceHolder$password.value = '<ADMIN_PASSWORD_PLACEHOLDER>';"
 

@@ -76,7 +76,7 @@ Partial Public Class CheckoutReceipt
                 ' only when it is above zero. Any other country shows no tax line.
                 If objCartDetail.ShipCountryID = 1 Then
                     lblTaxAmount.Visible = True
-                    lblTaxAmount.Text = "" & objCartDetail.TaxAmount.ToString("C") & ""
+                    lblTaxAmount.Text = objCartDetail.TaxAmount.ToString("C")
                 ElseIf objCartDetail.ShipCountryID = 2 Then
                     If objCartDetail.PSTTaxAmount > 0 Then
                         lblPSTTaxAmount.Visible = True
@@ -84,11 +84,11 @@ Partial Public Class CheckoutReceipt
                     End If
                     If objCartDetail.GSTTaxAmount > 0 Then
                         lblGSTTaxAmount.Visible = True
-                        lblGSTTaxAmount.Text = "GST:" & objCartDetail.GSTTaxAmount.ToString("C") & ""
+                        lblGSTTaxAmount.Text = "GST:" & objCartDetail.GSTTaxAmount.ToString("C")
                     End If
                     If objCartDetail.HSTTaxAmount > 0 Then
                         lblHSTTaxAmount.Visible = True
-                        lblHSTTaxAmount.Text = "HST:" & objCartDetail.HSTTaxAmount.ToString("C") & ""
+                        lblHSTTaxAmount.Text = "HST:" & objCartDetail.HSTTaxAmount.ToString("C")
                     End If
                 End If
 

@@ -60,7 +60,7 @@ Public Class CheckoutReceiptPrintable
                 ' other country sets no tax label here.
                 If OrderRow.ShipCountryID = 1 Then
                     lblTaxAmount.Visible = True
-                    lblTaxAmount.Text = "" & OrderRow.TaxAmount.ToString("C") & ""
+                    lblTaxAmount.Text = OrderRow.TaxAmount.ToString("C")
                 ElseIf OrderRow.ShipCountryID = 2 Then 'Canada
                     'PST
                     If OrderRow.PSTTaxAmount > 0 Then
@@ -73,12 +73,12 @@ Public Class CheckoutReceiptPrintable
                     'GST
                     If OrderRow.GSTTaxAmount > 0 Then
                         lblGSTTaxAmount.Visible = True
-                        lblGSTTaxAmount.Text = "GST:" & OrderRow.GSTTaxAmount.ToString("C") & ""
+                        lblGSTTaxAmount.Text = "GST:" & OrderRow.GSTTaxAmount.ToString("C")
                     End If
                     'HST
                     If OrderRow.HSTTaxAmount > 0 Then
                         lblHSTTaxAmount.Visible = True
-                        lblHSTTaxAmount.Text = "HST:" & OrderRow.HSTTaxAmount.ToString("C") & ""
+                        lblHSTTaxAmount.Text = "HST:" & OrderRow.HSTTaxAmount.ToString("C")
                     End If
                 End If
                 lblGrandTotal.Text = OrderRow.GrandTotal.ToString("C")

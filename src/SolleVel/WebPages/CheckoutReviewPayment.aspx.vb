@@ -1,7 +1,6 @@
 Imports ZenmeVo.SolleVel.BusinessClasses
 Imports System.Data.SqlClient
 Imports System.Web.UI.WebControls
-Imports System.Web.UI.WebControls.ListItemType
 Namespace SolleVel.WebPages
 Public Class CheckoutReviewPayment
     Inherits ZenmeVo.SolleVel.BaseClasses.WebPage
@@ -105,7 +104,7 @@ Public Class CheckoutReviewPayment
                 lblCurrency.Visible = False
             End If
             lblTaxAmount.Visible = True
-            lblTaxAmount.Text = "" & MyCartDetails.TaxAmount.ToString("C") & ""
+            lblTaxAmount.Text = MyCartDetails.TaxAmount.ToString("C")
 
 
             lblGrandTotal.Text = MyCartDetails.GrandTotal.ToString("C")
@@ -164,10 +163,10 @@ Public Class CheckoutReviewPayment
                 Dim ExtendedAmount As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal(CType(e.Item.FindControl("ExtendedAmount"), Label).Text))
                 Dim ListDiscount As Double = Convert.ToDouble(WebHelpers.SafeCastDecimal(e.Item.Cells(5).Text))
                 If ExtendedAmount < 0 Then
-                    e.Item.Cells(1).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
-                    e.Item.Cells(2).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
-                    e.Item.Cells(3).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
-                    e.Item.Cells(4).BackColor = Drawing.Color.FromArgb(CType(217, Integer), CType(227, Integer), CType(231, Integer))
+                    e.Item.Cells(1).BackColor = Drawing.Color.FromArgb(217, 227, 231)
+                    e.Item.Cells(2).BackColor = Drawing.Color.FromArgb(217, 227, 231)
+                    e.Item.Cells(3).BackColor = Drawing.Color.FromArgb(217, 227, 231)
+                    e.Item.Cells(4).BackColor = Drawing.Color.FromArgb(217, 227, 231)
                 End If
                 If ListDiscount < 0 And ExtendedAmount > 0 Then
                     CType(e.Item.FindControl("ExtendedAmount"), Label).Text = "<span style='TEXT-DECORATION: line-through'>" & String.Format("{0:c}", ExtendedAmount) & "</span><br><font Color='Red'>" & String.Format("{0:c}", (ExtendedAmount + ListDiscount)) & "</font>"
@@ -327,7 +326,7 @@ Public Class CheckoutReviewPayment
                         End If
                         Dim OrderNumberString As String
                         If MyCartDetails.PONumber.Length > 0 Then
-                            OrderNumberString = MyOrderID.ToString & " For PO#:" & WebHelpers.SafeCastString(MyCartDetails.PONumber)
+                            OrderNumberString = MyOrderID.ToString & " For PO#:" & MyCartDetails.PONumber
                         Else
                             OrderNumberString = MyOrderID.ToString
                         End If

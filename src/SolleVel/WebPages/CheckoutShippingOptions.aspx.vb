@@ -36,7 +36,7 @@ Public Class CheckoutShippingOptions
 
                 If CartDetails.ShipCountryID <= 5 Then
                     ShoppingCart.UpdateCartTotals(CheckoutCode.Text)
-                    ShoppingCart.UpdateCartCheckoutStepID(CheckoutCode.Text, WebHelpers.CheckoutSteps.Shipping)
+                    ShoppingCart.UpdateCartCheckoutStepID(CheckoutCode.Text, BaseClasses.Common.CheckoutSteps.Shipping)
                     PopulateShippingCostList(ApprovedDealer)
                     MyList.Visible = False
                 Else
@@ -61,7 +61,7 @@ Public Class CheckoutShippingOptions
 
             End If
 
-            WebHelpers.VerifyCheckoutStep(CheckoutCode.Text, WebHelpers.CheckoutSteps.Shipping)
+            WebHelpers.VerifyCheckoutStep(CheckoutCode.Text, BaseClasses.Common.CheckoutSteps.Shipping)
 
         Catch ex As Exception
             Throw ex

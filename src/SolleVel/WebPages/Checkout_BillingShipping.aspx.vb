@@ -190,10 +190,10 @@ Partial Public Class CheckoutBillingShipping
         End If
         ' "0" is the value of the "---Select ...---" entry, so a field still on its placeholder
         ' stays selectable.
-        If (ddlBillCountryID.SelectedValue.ToString() <> "0") Then
+        If (ddlBillCountryID.SelectedValue <> "0") Then
             ddlBillCountryID.Enabled = False
         End If
-        If (cmbBillStateProvince.SelectedValue.ToString() <> "0") Then
+        If (cmbBillStateProvince.SelectedValue <> "0") Then
             cmbBillStateProvince.Enabled = False
         End If
         ' Postal code is also locked for country ids above 2. Only 1 and 2 have state lists, and
@@ -227,10 +227,10 @@ Partial Public Class CheckoutBillingShipping
             txtShipCity.ReadOnly = True
             txtShipCity.Enabled = False
         End If
-        If (cmbShipStateProvince.SelectedValue.ToString() <> "0") Then
+        If (cmbShipStateProvince.SelectedValue <> "0") Then
             cmbShipStateProvince.Enabled = False
         End If
-        If (ddlShipCountryID.SelectedValue.ToString() <> "0") Then
+        If (ddlShipCountryID.SelectedValue <> "0") Then
             ddlShipCountryID.Enabled = False
         End If
         If (txtShipPostalCode.Text.Trim.Length > 0) Or (CInt(ddlShipCountryID.SelectedValue) > 2) Then
@@ -272,8 +272,7 @@ Partial Public Class CheckoutBillingShipping
         Try
             Dim cust As New ZenmeVo.SolleVel.BusinessClasses.Customers
             Dim sc As New ZenmeVo.SolleVel.BusinessClasses.ShoppingCart
-            Dim custDetails As New ZenmeVo.SolleVel.BusinessClasses.Customers.CustomerDetails
-            custDetails = cust.ReturnCustomerDetails(WebHelpers.ValueUserIdentity())
+            Dim custDetails As ZenmeVo.SolleVel.BusinessClasses.Customers.CustomerDetails = cust.ReturnCustomerDetails(WebHelpers.ValueUserIdentity())
 
 
             ' The cart id is taken from the cookie again and written back into CheckoutCode.
@@ -382,13 +381,13 @@ Partial Public Class CheckoutBillingShipping
     ''' Besides filling the cart, this stores the cart id in CheckoutCode. FillCartDetails and
     ''' VerifyCheckoutStep read it from there, so this has to run before them on first load.
     ''' </summary>
-    Private Sub UpdateCartDetailsFromCustomer(ByVal overwrightCartData As Boolean)
+    Private Sub UpdateCartDetailsFromCustomer(ByVal overwriteCartData As Boolean)
         Try
-            Dim user As New ZenmeVo.SolleVel.BusinessClasses.ShoppingCart
+            Dim sc As New ZenmeVo.SolleVel.BusinessClasses.ShoppingCart
             Dim cartID As Integer = WebHelpers.ReturnCartIdFromCookie(True)
             Dim userID As Integer = WebHelpers.ValueUserIdentity()
 
-            user.UpdateCartDetailsFromCustomer(cartID, userID, overwrightCartData)
+            sc.UpdateCartDetailsFromCustomer(cartID, userID, overwriteCartData)
 
             CheckoutCode.Text = cartID.ToString
         Catch ex As Exception
@@ -402,11 +401,11 @@ Partial Public Class CheckoutBillingShipping
     ''' </summary>
     Private Sub UpdateCartDetailsFromERP(ByVal erpCustID As String, ByVal email As String, ByVal poNumber As String, ByVal billERPAddrID As Integer, ByVal shipERPAddrID As Integer)
         Try
-            Dim user As New ZenmeVo.SolleVel.BusinessClasses.ShoppingCart
+            Dim sc As New ZenmeVo.SolleVel.BusinessClasses.ShoppingCart
             Dim cartID As Integer = WebHelpers.ReturnCartIdFromCookie(True)
             Dim userID As Integer = WebHelpers.ValueUserIdentity()
 
-            user.UpdateCartDetailsFromERP(cartID, erpCustID, userID, email, poNumber, billERPAddrID, shipERPAddrID)
+            sc.UpdateCartDetailsFromERP(cartID, erpCustID, userID, email, poNumber, billERPAddrID, shipERPAddrID)
 
             CheckoutCode.Text = cartID.ToString
         Catch ex As Exception
@@ -432,7 +431,7 @@ Partial Public Class CheckoutBillingShipping
                 ' Setting SelectedValue to a value the list lacks throws. The empty catch leaves
                 ' the current selection in that case. The country has to be selected before
                 ' FillBillStateProv, because that call rebuilds the state list for that country.
-                ddlBillCountryID.SelectedValue = WebHelpers.SafeCastInteger(scDetails.BillCountryID).ToString()
+                ddlBillCountryID.SelectedValue = scDetails.BillCountryID.ToString()
             Catch ex As Exception
             End Try
             FillBillStateProv(scDetails.BillCountryID)
@@ -453,13 +452,13 @@ Partial Public Class CheckoutBillingShipping
             txtShipCity.Text = scDetails.ShipCity
             Try
                 'Since Country Is Not Required On The Shipping Address, Set To Billing & Run The Appropriate Fill Method.
-                If (WebHelpers.SafeCastInteger(scDetails.ShipCountryID) = 0) Then
+                If (scDetails.ShipCountryID = 0) Then
                     ' An unset shipping country falls back to the billing country for both the
                     ' selection and the state list.
-                    ddlShipCountryID.SelectedValue = WebHelpers.SafeCastInteger(scDetails.BillCountryID).ToString()
+                    ddlShipCountryID.SelectedValue = scDetails.BillCountryID.ToString()
                     FillShipStateProv(scDetails.BillCountryID)
                 Else
-                    ddlShipCountryID.SelectedValue = WebHelpers.SafeCastInteger(scDetails.ShipCountryID).ToString()
+                    ddlShipCountryID.SelectedValue = scDetails.ShipCountryID.ToString()
                     FillShipStateProv(scDetails.ShipCountryID)
                 End If
             Catch ex As Exception
@@ -555,7 +554,7 @@ Partial Public Class CheckoutBillingShipping
             scDetails.MASShipMethKey = storedDetails.MASShipMethKey
             scDetails.TaxExempt = storedDetails.TaxExempt
 
-            scDetails.PONumber = WebHelpers.SafeCastString(txtPONumber.Text)
+            scDetails.PONumber = txtPONumber.Text
             scDetails.FreeUpgradeShipping = storedDetails.FreeUpgradeShipping
 
             sc.UpdateCartDetailsFromCheckout(cartID, scDetails)

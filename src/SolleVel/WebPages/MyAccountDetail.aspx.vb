@@ -79,7 +79,7 @@ Partial Public Class CustomerDetailsPage
 
                 AddDealerCountries(CustDetails.ApprovedDealer)
                 Try
-                    ddlBillCountryID.SelectedValue = WebHelpers.SafeCastInteger(CustDetails.CountryID).ToString
+                    ddlBillCountryID.SelectedValue = CustDetails.CountryID.ToString
                 Catch ex As Exception
 
                 End Try
@@ -278,9 +278,9 @@ Partial Public Class CustomerDetailsPage
 
             If approvedDealer Or WebHelpers.AdminMode = True Then
 
-                Dim ds As DropdownLists
-                ds = New DropdownLists
-                Dim Countries As DataSet = ds.ConvertDataReaderToDataSet(ds.ReturnCountryList)
+                Dim dl As DropdownLists
+                dl = New DropdownLists
+                Dim Countries As DataSet = dl.ConvertDataReaderToDataSet(dl.ReturnCountryList)
 
                 Me.ddlBillCountryID.DataTextField = "CountryName"
                 Me.ddlBillCountryID.DataValueField = "CountryID"
@@ -323,10 +323,10 @@ Partial Public Class CustomerDetailsPage
                 txtBillCity.ReadOnly = True
                 txtBillCity.Enabled = False
             End If
-            If cmbBillStateProvince.SelectedValue.ToString <> "0" Then
+            If cmbBillStateProvince.SelectedValue <> "0" Then
                 cmbBillStateProvince.Enabled = False
             End If
-            If ddlBillCountryID.SelectedValue.ToString <> "0" Then
+            If ddlBillCountryID.SelectedValue <> "0" Then
                 ddlBillCountryID.Enabled = False
             End If
             If txtBillPostalCode.Text.Length > 0 Or CInt(ddlBillCountryID.SelectedValue) > 2 Then

@@ -81,9 +81,7 @@ Public Class MyNewAccountDetail
             End If
             CustomerDetails.MASCustomerKey = 0
 
-            Dim results As Integer = AddCustomerRef.InsertCustomerDetails(txtUserID.Text, CustomerDetails)
-
-            Return results
+            Return AddCustomerRef.InsertCustomerDetails(txtUserID.Text, CustomerDetails)
         Catch ex As Exception
 
             Throw ex

@@ -24,7 +24,6 @@ Namespace SolleVel.WebPages
 
                     'Build the quote script if there is one 
                     Dim QuoteData As New DataSet
-                    Dim strITName As String = ""
 
                     Try
                         'Get Quote Data If Any
@@ -59,13 +58,12 @@ Namespace SolleVel.WebPages
                                 ATSSet = WebHelpers.SafeCastInteger(QuoteData.Tables(0).Rows(0)("StockSet"))
                                 ATSL = WebHelpers.SafeCastInteger(QuoteData.Tables(0).Rows(0)("StockL"))
                                 ATSR = WebHelpers.SafeCastInteger(QuoteData.Tables(0).Rows(0)("StockR"))
-                                Dim QuoteUnitOption_Post As Integer = QuoteUnitOption
                                 'Availabilty Indicators
                                 'If no products are available at all for the selection then show red light.
-                                If (ATSSingle <= 0 And QuoteUnitOption_Post = 1) Or (ATSSet <= 0 And QuoteUnitOption_Post = 2) Or (ATSL <= 0 And QuoteUnitOption_Post = 3) Or (ATSR <= 0 And QuoteUnitOption_Post = 4) Then
+                                If (ATSSingle <= 0 And QuoteUnitOption = 1) Or (ATSSet <= 0 And QuoteUnitOption = 2) Or (ATSL <= 0 And QuoteUnitOption = 3) Or (ATSR <= 0 And QuoteUnitOption = 4) Then
                                     lblQuoteStockStatus.InnerHtml = "<img src='/images/DashRedLight.gif' />"
 
-                                ElseIf (ATSSingle >= QuoteQTY And QuoteUnitOption_Post = 1) Or (ATSSet >= QuoteQTY And QuoteUnitOption_Post = 2) Or (ATSL >= QuoteQTY And QuoteUnitOption_Post = 3) Or (ATSR >= QuoteQTY And QuoteUnitOption_Post = 4) Then
+                                ElseIf (ATSSingle >= QuoteQTY And QuoteUnitOption = 1) Or (ATSSet >= QuoteQTY And QuoteUnitOption = 2) Or (ATSL >= QuoteQTY And QuoteUnitOption = 3) Or (ATSR >= QuoteQTY And QuoteUnitOption = 4) Then
                                     'If there are enough products available then show green light.
                                     lblQuoteStockStatus.InnerHtml = "<img src='/images/DashGreenLight.gif' />"
                                 Else
@@ -73,7 +71,7 @@ Namespace SolleVel.WebPages
                                     lblQuoteStockStatus.InnerHtml = "<img src='/images/DashYellowLight.gif' />"
                                 End If
 
-                                lblQuotePartNumber.InnerHtml = WebHelpers.SafeCastString(QuoteData.Tables(0).Rows(0)("ProdDesc")) + strITName
+                                lblQuotePartNumber.InnerHtml = WebHelpers.SafeCastString(QuoteData.Tables(0).Rows(0)("ProdDesc"))
                                 'We need to always show prices because dealer prices don't work on this site
                                 If WebHelpers.SafeCastDecimal(QuoteData.Tables(0).Rows(0)("Price")) <> WebHelpers.SafeCastDecimal(QuoteData.Tables(0).Rows(0)("RetailPrice")) Then
                                     lblQuoteUnitPrice.InnerHtml = String.Format("{0:c}", WebHelpers.SafeCastDecimal(QuoteData.Tables(0).Rows(0)("Price"))) + "<div style='COLOR: red; TEXT-DECORATION: line-through'>" + String.Format("{0:c}", WebHelpers.SafeCastDecimal(QuoteData.Tables(0).Rows(0)("RetailPrice"))) + "</div>"
@@ -145,7 +143,7 @@ Namespace SolleVel.WebPages
                     ' The unit the line holds (1 single, 2 set, 3 left, 4 right) has no stock.
                     Dim UnitOutOfStock As Boolean = (AvailableSingle <= 0 And itemUnitOption = 1) Or (AvailableSet <= 0 And itemUnitOption = 2) Or (AvailableLeft <= 0 And itemUnitOption = 3) Or (AvailableRight <= 0 And itemUnitOption = 4)
                     If UnitOutOfStock Then
-                        Dim strItemID As String = WebHelpers.SafeCastString(CType(e.Item.FindControl("ItemID"), Label).Text)
+                        Dim strItemID As String = CType(e.Item.FindControl("ItemID"), Label).Text
                         Dim returnVals As BusinessClasses.InventoryData = erp.GetInventoryData(QuantityRequested, strItemID, "")
                         LeadTimeExpectedDate = returnVals.LeadTime
                         LeadTimeMessage = "<Font color='Red''>Date Expected : " & Format(LeadTimeExpectedDate, "Short Date") & "</font>"
@@ -155,7 +153,7 @@ Namespace SolleVel.WebPages
                         LeadTimeMessage = ""
                     End If
 
-                    If UnitOutOfStock Then 'if any qty is in stock
+                    If UnitOutOfStock Then
                         CType(e.Item.FindControl("imgDashRedLight"), Web.UI.WebControls.Image).Visible = True
                         CType(e.Item.FindControl("imgDashYellowLight"), Web.UI.WebControls.Image).Visible = False
                         CType(e.Item.FindControl("imgDashGreenLight"), Web.UI.WebControls.Image).Visible = False
@@ -199,7 +197,7 @@ Namespace SolleVel.WebPages
                             CType(e.Item.FindControl("RetailExtendedAmount"), System.Web.UI.WebControls.Label).Visible = True
                             CType(e.Item.FindControl("ExtendedAmount"), System.Web.UI.WebControls.Label).Visible = False
                         Else
-                            CType(e.Item.FindControl("ExtendedAmount"), System.Web.UI.WebControls.Label).Text = String.Format("{0:c}", String.Format("{0:c}", ItemExtended))
+                            CType(e.Item.FindControl("ExtendedAmount"), System.Web.UI.WebControls.Label).Text = String.Format("{0:c}", ItemExtended)
                         End If
 
                         'Show properly formatted item price
@@ -300,7 +298,7 @@ Namespace SolleVel.WebPages
 
                 If ClsCart.ReturnCartItemCount(CartID) <> 0 Then
 
-                    ClsCart.UpdateCartCheckoutStepID(CartID, 1)
+                    ClsCart.UpdateCartCheckoutStepID(CartID, BaseClasses.Common.CheckoutSteps.BillingShippingInfo)
                     If WebHelpers.DebugMode Then
                         Response.Redirect("/SecureSSL/CheckoutBillingShipping.aspx")
                     Else
@@ -458,17 +456,17 @@ Namespace SolleVel.WebPages
                 Dim CartID As Integer = WebHelpers.ReturnCartIdFromCookie(True)
 
                 Dim objCart As New BusinessClasses.ShoppingCart
-                Dim flgAdminFromAddress As String
+                Dim itemPlacedID As String
                 If WebHelpers.AdminMode Then
-                    flgAdminFromAddress = "P"
+                    itemPlacedID = "P"
                 Else
-                    flgAdminFromAddress = "I"
+                    itemPlacedID = "I"
                 End If
 
                 If e.CommandName = "LostSale" Then
                     'Insert into CommentHistory for lost sale
                     Dim strITID As String = e.CommandArgument.ToString
-                    objCart.InsertCartItemLostSale(CartID, strITID, WebHelpers.SafeCastInteger(CType(e.Item.FindControl("Quantity"), TextBox).Text), flgAdminFromAddress)
+                    objCart.InsertCartItemLostSale(CartID, strITID, WebHelpers.SafeCastInteger(CType(e.Item.FindControl("Quantity"), TextBox).Text), itemPlacedID)
                     MyError.Text = "Thank you for helping us serve you better."
                     PopulateShoppingCartList()
                     Exit Sub
