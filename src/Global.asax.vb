@@ -23,7 +23,7 @@ Public Class Global_asax
             Dim strRequestedURL As String = Request.RawUrl.ToLower()
 
             If ((strRequestedURL.IndexOf("/products/") > -1) Or (strRequestedURL.IndexOf("/catalogs/") > -1)) And (strRequestedURL.IndexOf("aspx") > -1) And strRequestedURL.IndexOf("defaulterror") = -1 Then
-                Dim iitemRouting As ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog = New ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog()
+                Dim itemRouting As ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog = New ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog()
 
                 strRequestedURL = strRequestedURL.Replace("'", "").Replace("drop", "").Replace("delete", "").Replace("insert", "").Replace(";", "").Replace("update", "")
 
@@ -32,7 +32,7 @@ Public Class Global_asax
                     strRequestedURL = (strRequestedURL.Substring(0, strRequestedURL.IndexOf("?")))
                 End If
 
-                Dim strCustomPageURL As String = iitemRouting.ReturnCustomURLPath(strRequestedURL)
+                Dim strCustomPageURL As String = itemRouting.ReturnCustomURLPath(strRequestedURL)
 
                 If strCustomPageURL.Length > 0 Then
                     If strCustomPageInfo.Length = 0 Then

@@ -229,7 +229,6 @@ Public Class WebOrderMaint
     <WebMethod(), _
     SoapHeader("sHeader")> _
     Public Function ReturnWebOrderDetails(ByVal orderID As Integer) As ShoppingCart.CartDetails
-        Dim orderDetails As ShoppingCart.CartDetails
         Dim ordersObj As Orders
         Dim username As String
         Dim password As String
@@ -240,8 +239,7 @@ Public Class WebOrderMaint
             password = sHeader.Password
             If Me.verifyCaller(username, password) = 1 Then
                 ordersObj = New Orders
-                orderDetails = ordersObj.ReturnOrderDetails(orderID)
-                Return orderDetails
+                Return ordersObj.ReturnOrderDetails(orderID)
             Else
                 'Party too dangerous to let in
                 Throw (New Exception("Access To Web Service Denied"))

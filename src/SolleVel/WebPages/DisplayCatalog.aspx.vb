@@ -20,11 +20,7 @@ Namespace SolleVel.WebPages
             If Not Me.Page.IsPostBack Then
                 Try
                     Dim objOnlineCatalog As OnlineCatalog
-                    Dim sPageTitle As String
-                    Dim sMetaDesc As String
                     Dim hshResult As Hashtable
-                    Dim iInventorySalesCatalogID As Integer
-                    Dim iGridTypeID As Integer
                     Dim iTabTypeID As Integer
                     Dim iTabIndex As Integer
                     Dim sTabText As String
@@ -210,8 +206,6 @@ Namespace SolleVel.WebPages
 
             Dim ctlField As Control
             Dim col As DataColumn
-            Dim sGridType As String = ""
-            Dim sKeepApps As String = ""
 
             Dim sValue As String
 
@@ -243,7 +237,7 @@ Namespace SolleVel.WebPages
                         ' next column.
                         Try
                             If Not ctlField Is Nothing Then
-                                sValue = WebHelpers.SafeCastString((CType(e.Item.DataItem, System.Data.DataRow))("" & col.ColumnName & ""))
+                                sValue = WebHelpers.SafeCastString((CType(e.Item.DataItem, System.Data.DataRow))(col.ColumnName))
 
                                 If col.ColumnName = "ItemIdentifier" Or col.ColumnName = "RingSetPartNo" Or col.ColumnName = "WristPinPartNo" Or col.ColumnName = "CirclipPartNo" Or col.ColumnName = "SleevePartNo" Or col.ColumnName = "GasketPartNo" Then
                                     If sValue <> "" Then
@@ -335,8 +329,8 @@ Namespace SolleVel.WebPages
             Try
                 ' Each item's value is the address to redirect to. An empty value and the "0"
                 ' prompt do nothing.
-                If (ddlCatalogList.SelectedValue.ToString() <> "") And (ddlCatalogList.SelectedValue.ToString() <> "0") Then
-                    Response.Redirect(ddlCatalogList.SelectedValue.ToString())
+                If (ddlCatalogList.SelectedValue <> "") And (ddlCatalogList.SelectedValue <> "0") Then
+                    Response.Redirect(ddlCatalogList.SelectedValue)
                 End If
             Catch ex As Exception
                 Throw ex

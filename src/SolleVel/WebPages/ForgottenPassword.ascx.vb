@@ -15,8 +15,8 @@ Partial Class ForgottenPassword
 
             Try
                 'Create customer Business class
-                Dim object1 As New ZenmeVo.SolleVel.BusinessClasses.Customers
-                If object1.EmailForgottenPassword(txtEmail.Text.Trim) = True Then
+                Dim oCustomer As New ZenmeVo.SolleVel.BusinessClasses.Customers
+                If oCustomer.EmailForgottenPassword(txtEmail.Text.Trim) = True Then
                     'Account found
                     MyError.Text = "Your Password Will Be Sent Shortly."
 

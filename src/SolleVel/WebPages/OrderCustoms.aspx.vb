@@ -10,8 +10,8 @@ Public Class OrderCustoms
             ' Zero or less means no signed-in customer. The account box stays empty and only the
             ' error shows.
             If intCustNo > 0 Then
-                Dim c As New BusinessClasses.Customers
-                Dim cDetail As BusinessClasses.Customers.CustomerDetails = c.ReturnCustomerDetails(intCustNo)
+                Dim oCustomer As New BusinessClasses.Customers
+                Dim cDetail As BusinessClasses.Customers.CustomerDetails = oCustomer.ReturnCustomerDetails(intCustNo)
 
                 ' Only approved dealers see their ERP id. Anyone else gets the placeholder text,
                 ' which is also what the email's dealer line will carry.

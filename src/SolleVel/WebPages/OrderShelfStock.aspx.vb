@@ -47,7 +47,7 @@ Public Class OrderShelfStock
 
         Dim strOrderEmail As String
         Dim intItemCount As Integer
-        Dim strItemNumber As String
+        Dim strQuantity As String
         Dim strPartNo As String
         Dim strComment As String
         Dim strType As String
@@ -89,7 +89,7 @@ Public Class OrderShelfStock
                     ' FindControl relies on the IDs txtQty1 to txtQty10 and their sibling
                     ' controls. If one is renamed, the cast yields Nothing, .Text throws, and the
                     ' Catch shows the generic error.
-                    strItemNumber = CType(Form.FindControl("txtQty" & intItemCount.ToString), TextBox).Text
+                    strQuantity = CType(Form.FindControl("txtQty" & intItemCount.ToString), TextBox).Text
                     strPartNo = CType(Form.FindControl("txtPartNo" & intItemCount.ToString), TextBox).Text
                     strComment = CType(Form.FindControl("txtComment" & intItemCount.ToString), TextBox).Text
                     ' If both buttons report checked, Individual wins.
@@ -102,10 +102,10 @@ Public Class OrderShelfStock
                     End If
                     ' A row is dropped only when all four fields are blank, so a comment-only row
                     ' is still sent.
-                    If strItemNumber = "" And strPartNo = "" And strComment = "" And strType = "" Then
+                    If strQuantity = "" And strPartNo = "" And strComment = "" And strType = "" Then
 
                     Else
-                        strOrderEmail &= strItemNumber.PadRight(10) & strType.PadRight(20) & strPartNo.PadRight(20) & strComment.PadRight(10) & vbCrLf
+                        strOrderEmail &= strQuantity.PadRight(10) & strType.PadRight(20) & strPartNo.PadRight(20) & strComment.PadRight(10) & vbCrLf
                     End If
                 Next
                 strOrderEmail &= vbCrLf & vbCrLf

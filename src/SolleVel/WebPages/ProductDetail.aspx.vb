@@ -20,7 +20,7 @@ Public Class ProductDetail
 
             'To display the price in the price area...
             Dim odsProducts As DataSet
-            Dim bllPinsProduct As New ZenmeVo.SolleVel.BusinessClasses.ERPHelper
+            Dim bllERPHelper As New ZenmeVo.SolleVel.BusinessClasses.ERPHelper
             
                 'set the page title to the first 25 characters of the ITEMID of the part
                 Try
@@ -40,7 +40,7 @@ Public Class ProductDetail
                 Dim intAppID As Integer = WebHelpers.SafeCastInteger(Request.QueryString("AppID"))
 
                 Dim dblItempriceUnit As Double
-                dblItempriceUnit = bllPinsProduct.ReturnItemPrice(strItemID)
+                dblItempriceUnit = bllERPHelper.ReturnItemPrice(strItemID)
 
                 odsProducts = bllProduct.ReturnProductDetail(strItemID, intAppID, dblItempriceUnit)
 
@@ -58,21 +58,21 @@ Public Class ProductDetail
                 ' Same rule as specifications: the placeholder is added only for an existing
                 ' product with no applications.
                 If odsProducts.Tables("tblProductApplications").Rows.Count = 0 And odsProducts.Tables("tblProducts").Rows.Count > 0 Then
-                    Dim drAttributes As DataRow
-                    drAttributes = odsProducts.Tables("tblProductApplications").NewRow()
-                    drAttributes.Item("ItemID") = strItemID
-                    drAttributes.Item("FormattedLink") = "There are no applications for this item."
-                    odsProducts.Tables("tblProductApplications").Rows.Add(drAttributes)
+                    Dim drApplications As DataRow
+                    drApplications = odsProducts.Tables("tblProductApplications").NewRow()
+                    drApplications.Item("ItemID") = strItemID
+                    drApplications.Item("FormattedLink") = "There are no applications for this item."
+                    odsProducts.Tables("tblProductApplications").Rows.Add(drApplications)
                 End If
 
                 ' Same rule for contents: the message goes in BOMItemID because that column is
                 ' what displays the contents.
                 If odsProducts.Tables("tblProductBOMItems").Rows.Count = 0 And odsProducts.Tables("tblProducts").Rows.Count > 0 Then
-                    Dim drAttributes As DataRow
-                    drAttributes = odsProducts.Tables("tblProductBOMItems").NewRow()
-                    drAttributes.Item("ItemID") = strItemID
-                    drAttributes.Item("BOMItemID") = "Item contents are not available for this item."
-                    odsProducts.Tables("tblProductBOMItems").Rows.Add(drAttributes)
+                    Dim drBOMItems As DataRow
+                    drBOMItems = odsProducts.Tables("tblProductBOMItems").NewRow()
+                    drBOMItems.Item("ItemID") = strItemID
+                    drBOMItems.Item("BOMItemID") = "Item contents are not available for this item."
+                    odsProducts.Tables("tblProductBOMItems").Rows.Add(drBOMItems)
                 End If
 
 

@@ -52,16 +52,16 @@ Public Class RingSearch
     ''' </summary>
     Protected Sub RingDatabinder(sender As Object, e As RepeaterItemEventArgs)
         Try
-            Dim controlCasted As System.Web.UI.Control
-            Dim linkBase As String
+            Dim ctlField As System.Web.UI.Control
+            Dim tipText As String
             ' Header, footer and separator items have no DataItem, so the DataRowView cast below
             ' is reached only for data rows.
             If (e.Item.ItemType = ListItemType.Item) Or (e.Item.ItemType = ListItemType.AlternatingItem) Then
                 'Shaded Rows
                 If (e.Item.ItemType = ListItemType.AlternatingItem) Then
-                    controlCasted = e.Item.FindControl("GridRow")
+                    ctlField = e.Item.FindControl("GridRow")
                     Try
-                        If controlCasted IsNot Nothing Then
+                        If ctlField IsNot Nothing Then
                             CType(e.Item.FindControl("GridRow"), System.Web.UI.HtmlControls.HtmlTableRow).Attributes.Add("class", "altrowbgcolor")
                         End If
                     Catch ex As Exception
@@ -69,35 +69,35 @@ Public Class RingSearch
                     End Try
                 End If
                 For Each dc As DataColumn In CType(e.Item.DataItem, System.Data.DataRowView).DataView.Table.Columns
-                    controlCasted = e.Item.FindControl("lit" & dc.ColumnName)
+                    ctlField = e.Item.FindControl("lit" & dc.ColumnName)
                     ' Errors are swallowed per column, so one failing cell does not stop the rest
                     ' of the row.
                     Try
-                        If controlCasted IsNot Nothing Then
+                        If ctlField IsNot Nothing Then
                             ' Square brackets are removed from every value before it is shown.
-                            Dim rawContent As String = CType(e.Item.DataItem, System.Data.DataRowView).Item("" & dc.ColumnName & "").ToString.Replace("[", "").Replace("]", "")
-                            If controlCasted.ID = "litRINGKITTOPTYPE" Or controlCasted.ID = "litRINGKITSECTYPE" Or controlCasted.ID = "litRINGKITOILTYPE" Then
-                                If controlCasted.ID = "litRINGKITTOPTYPE" Then
-                                    linkBase = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITTOPTYPEDESC").ToString
-                                ElseIf controlCasted.ID = "litRINGKITSECTYPE" Then
-                                    linkBase = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITSECTYPEDESC").ToString
-                                ElseIf controlCasted.ID = "litRINGKITOILTYPE" Then
-                                    linkBase = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITOILTYPEDESC").ToString
+                            Dim rawContent As String = CType(e.Item.DataItem, System.Data.DataRowView).Item(dc.ColumnName).ToString.Replace("[", "").Replace("]", "")
+                            If ctlField.ID = "litRINGKITTOPTYPE" Or ctlField.ID = "litRINGKITSECTYPE" Or ctlField.ID = "litRINGKITOILTYPE" Then
+                                If ctlField.ID = "litRINGKITTOPTYPE" Then
+                                    tipText = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITTOPTYPEDESC").ToString
+                                ElseIf ctlField.ID = "litRINGKITSECTYPE" Then
+                                    tipText = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITSECTYPEDESC").ToString
+                                ElseIf ctlField.ID = "litRINGKITOILTYPE" Then
+                                    tipText = CType(e.Item.DataItem, System.Data.DataRowView).Item("RINGKITOILTYPEDESC").ToString
                                 Else
-                                    linkBase = ""
+                                    tipText = ""
                                 End If
                                 ' An empty type description still gives a tooltip.
-                                If linkBase = "" Then linkBase = "Please see catalog."
+                                If tipText = "" Then tipText = "Please see catalog."
                                 ' The Literal's parent must be a server-side table cell. If the
                                 ' cast fails, this column's text is not set either.
-                                CType(controlCasted.Parent, System.Web.UI.HtmlControls.HtmlTableCell).Attributes.Add("onmouseover", "Tip('" & HttpUtility.JavaScriptStringEncode(linkBase) & "')")
+                                CType(ctlField.Parent, System.Web.UI.HtmlControls.HtmlTableCell).Attributes.Add("onmouseover", "Tip('" & HttpUtility.JavaScriptStringEncode(tipText) & "')")
                             End If
                             If (dc.ColumnName = "ItemIdentifier") Then
                                 ' Asterisks are dropped from the URL but kept in the link text:
                                 ' "AB*12" links to /Products/AB12.aspx and shows AB*12.
-                                CType(controlCasted, System.Web.UI.WebControls.Literal).Text = "<a class='linkproduct' href='/Products/" & rawContent.Replace("*", "") & ".aspx'>" & rawContent & "</a>"
+                                CType(ctlField, System.Web.UI.WebControls.Literal).Text = "<a class='linkproduct' href='/Products/" & rawContent.Replace("*", "") & ".aspx'>" & rawContent & "</a>"
                             Else
-                                CType(controlCasted, System.Web.UI.WebControls.Literal).Text = rawContent
+                                CType(ctlField, System.Web.UI.WebControls.Literal).Text = rawContent
                             End If
                         End If
                     Catch ex As Exception
@@ -133,8 +133,8 @@ Public Class RingSearch
         Try
             ' Both values must be positive before the catalog is queried.
             If boreSize > 0 And ringType > 0 Then
-                Dim symRes As ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog = New ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog
-                Dim searchResults As DataSet = symRes.ReturnOnlineCatalogRings(ringType, boreSize)
+                Dim objOnlineCatalog As ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog = New ZenmeVo.SolleVel.BusinessClasses.OnlineCatalog
+                Dim searchResults As DataSet = objOnlineCatalog.ReturnOnlineCatalogRings(ringType, boreSize)
                 ' Type 4 binds the kit grid. Every other type binds the single-ring grid.
                 If ringType = 4 Then
                     If searchResults.Tables(0).Rows.Count > 0 Then

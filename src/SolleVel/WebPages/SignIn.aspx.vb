@@ -25,8 +25,8 @@ Namespace SolleVel.WebPages
 
             Try
                 If Trim(userid.Text) > "" And Trim(password.Text) > "" Then
-                    Dim encoder As SHA1 = SHA1.Create()
-                    Dim hashbyte As Byte() = encoder.ComputeHash(Encoding.Unicode.GetBytes(password.Text))
+                    Dim hasher As SHA1 = SHA1.Create()
+                    Dim hashbyte As Byte() = hasher.ComputeHash(Encoding.Unicode.GetBytes(password.Text))
                     Dim CustomerId As Integer
                     Dim Customer As New BusinessClasses.Customers
                     CustomerId = Customer.ReturnCustomerID(userid.Text, hashbyte)

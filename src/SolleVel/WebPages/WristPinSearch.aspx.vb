@@ -44,9 +44,6 @@ Partial Public Class WristPinSearch
 
         Try
 
-            Dim sPartNum As String = ""
-            Dim sPartDescription As String = ""
-            Dim qty As String
             If (e.Item.ItemType = ListItemType.Item) _
             Or (e.Item.ItemType = ListItemType.AlternatingItem) _
             Then
@@ -65,7 +62,7 @@ Partial Public Class WristPinSearch
                     Dim myControl As Control = e.Item.FindControl("lit" & column.ColumnName)
                     Try
                         If Not myControl Is Nothing Then
-                            Dim strValue As String = CType(e.Item.DataItem, System.Data.DataRowView)("" & column.ColumnName & "").ToString.Replace("[", "").Replace("]", "")
+                            Dim strValue As String = CType(e.Item.DataItem, System.Data.DataRowView)(column.ColumnName).ToString.Replace("[", "").Replace("]", "")
                             If column.ColumnName = "ItemIdentifier" Then
                                 CType(myControl, System.Web.UI.WebControls.Literal).Text = "<a class='linkproduct' href='/Products/" & strValue.Replace("*", "") & ".aspx'>" & strValue & "</a>"
                             Else
@@ -89,9 +86,6 @@ Partial Public Class WristPinSearch
 
         Try
 
-            Dim sPartNum As String = ""
-            Dim sPartDescription As String = ""
-            Dim qty As String
             If (e.Item.ItemType = ListItemType.Item) _
             Or (e.Item.ItemType = ListItemType.AlternatingItem) _
             Then
@@ -110,7 +104,7 @@ Partial Public Class WristPinSearch
                     Dim myControl As Control = e.Item.FindControl("lit" & column.ColumnName)
                     Try
                         If Not myControl Is Nothing Then
-                            Dim strValue As String = CType(e.Item.DataItem, System.Data.DataRowView)("" & column.ColumnName & "").ToString.Replace("[", "").Replace("]", "")
+                            Dim strValue As String = CType(e.Item.DataItem, System.Data.DataRowView)(column.ColumnName).ToString.Replace("[", "").Replace("]", "")
                             If column.ColumnName = "ItemIdentifier" Then
                                 CType(myControl, System.Web.UI.WebControls.Literal).Text = "<a class='linkproduct' href='/Products/" & strValue.Replace("*", "") & ".aspx'>" & strValue & "</a>"
                             Else
@@ -146,11 +140,11 @@ Partial Public Class WristPinSearch
         Try
             If pinDiameter > 0 Then
 
-                Dim iPin As OnlineCatalog = New OnlineCatalog()
-                Dim getPins As DataSet = iPin.ReturnOnlineCatalogPins(pinDiameter)
+                Dim objOnlineCatalog As OnlineCatalog = New OnlineCatalog()
+                Dim dsPins As DataSet = objOnlineCatalog.ReturnOnlineCatalogPins(pinDiameter)
 
-                If getPins.Tables(0).Rows.Count > 0 Then
-                    repPinGrid.DataSource = getPins
+                If dsPins.Tables(0).Rows.Count > 0 Then
+                    repPinGrid.DataSource = dsPins
                     repPinGrid.DataBind()
                     lblError.Text = "Piston pins matching your criteria are shown below.<br>"
                     lblError.Visible = True
@@ -184,11 +178,11 @@ Partial Public Class WristPinSearch
 
             If pinDiameter > 0 Then
 
-                Dim iPin As OnlineCatalog = New OnlineCatalog()
-                Dim getRetainingClips As DataSet = iPin.ReturnOnlineCatalogClips(pinDiameter)
+                Dim objOnlineCatalog As OnlineCatalog = New OnlineCatalog()
+                Dim dsRetainingClips As DataSet = objOnlineCatalog.ReturnOnlineCatalogClips(pinDiameter)
 
-                If getRetainingClips.Tables(0).Rows.Count > 0 Then
-                    repRetainingClipGrid.DataSource = getRetainingClips
+                If dsRetainingClips.Tables(0).Rows.Count > 0 Then
+                    repRetainingClipGrid.DataSource = dsRetainingClips
                     repRetainingClipGrid.DataBind()
                     lblRetainingClipError.Text = "Retaining clips matching your criteria are shown below.<br>"
                     lblRetainingClipError.Visible = True
