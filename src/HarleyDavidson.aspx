@@ -2,5 +2,5 @@
 <%@ Register Src="~/SolleVel/UserControls/PSCatalogLinks.ascx" TagPrefix="uc" TagName="PSCatalogLinks" %>
 <asp:Content ContentPlaceHolderID="ContentPlaceHolder" runat="server">
 <h1>Harley Davidson</h1>
-<uc:PSCatalogLinks ID="YamahaCatalogLinks" runat="server" TabTypeID="8" TabIndex="1" />
+<uc:PSCatalogLinks ID="HarleyDavidsonCatalogLinks" runat="server" TabTypeID="8" TabIndex="1" />
 </asp:Content>

@@ -4,15 +4,14 @@ Option Explicit On
 
 Namespace SolleVel.WebPages
 Partial Public Class HarleyDavidson
-    Inherits BaseClasses.WebPage
 
     '''<summary>
-    '''YamahaCatalogLinks control.
+    '''HarleyDavidsonCatalogLinks control.
     '''</summary>
     '''<remarks>
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents YamahaCatalogLinks As Global.ZenmeVo.SolleVel.UserControls.PSCatalogLinks
+    Protected WithEvents HarleyDavidsonCatalogLinks As Global.ZenmeVo.SolleVel.UserControls.PSCatalogLinks
 End Class
 End Namespace

@@ -1,13 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Web
-Imports System.Web.Services
-Imports System.Web.Services.Protocols
-Imports System.Xml.Serialization
-Imports System.ComponentModel
-Imports System.Web.UI
-
 Namespace SolleVel.WebPages
 
 Partial Public Class CustomerDetailsPage

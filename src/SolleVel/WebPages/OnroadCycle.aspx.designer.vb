@@ -4,7 +4,6 @@ Option Explicit On
 
 Namespace SolleVel.WebPages
 Partial Public Class OnroadCycle
-    Inherits BaseClasses.WebPage
 
     '''<summary>
     '''ApriliaCatalogLinks control.

@@ -4,7 +4,6 @@ Option Explicit On
 
 Namespace SolleVel.WebPages
 Partial Public Class WaterSnow
-    Inherits BaseClasses.WebPage
 
     '''<summary>
     '''KawasakiCatalogLinks control.
