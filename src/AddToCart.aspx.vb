@@ -55,7 +55,7 @@ Public Class AddToCart
                     ' error message.
                     If zResults = -2 Then
                         'Cart was Invalid
-                        Context.Response.Cookies("RalteLix").Expires = CDate("1/1/1980")
+                        Context.Response.Cookies("JE_CartID").Expires = CDate("1/1/1980")
                         cartId = WebHelpers.ReturnCartIdFromCookie(True)
                         zResults = oShoppingCart.InsertCartItem(cartId, WebHelpers.ValueItemID, WebHelpers.ValueQuantity, WebHelpers.ValueUnitOption)
                     End If
@@ -84,7 +84,7 @@ Public Class AddToCart
 
                     If zResults = -2 Then
                         'Cart Was Invalid
-                        Context.Response.Cookies("RalteLix").Expires = CDate("1/1/1980")
+                        Context.Response.Cookies("JE_CartID").Expires = CDate("1/1/1980")
                         cartId = WebHelpers.ReturnCartIdFromCookie(True)
                         zResults = oShoppingCart.InsertCartItemCoupon(cartId, WebHelpers.ValueCouponID)
                     End If

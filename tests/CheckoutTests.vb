@@ -110,6 +110,12 @@ Public Class CheckoutTests
         site.GetPage("/SecureSSL/CheckoutReceiptPrintable.aspx?OrderID=" & order)
         Assert.Contains("Rita Racer", site.Html)
         Assert.DoesNotContain("pageTracker", site.Html)
+
+        ' The order drops the cart's cookie, so the next add goes to a new cart the first time.
+        CartTests.AddItem(site, "PS-4030", 1)
+        Assert.Contains("Product+Was+Added+To+Your+Cart.", site.Url)
+        Assert.NotEqual(cartID, site.CartID())
+        Assert.Contains(Lines(site.CartID()).Rows.Cast(Of DataRow), Function(r) CStr(r("ItemID")).Trim = "PS-4030")
     End Sub
 
     ' The dealer's locked form, a drop-ship address, the UPS ground quote and

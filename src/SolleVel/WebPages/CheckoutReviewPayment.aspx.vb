@@ -345,7 +345,7 @@ Public Class CheckoutReviewPayment
                     End Try
                     Try
                         Call objCart.DeleteCart(MyCartID)
-                        Context.Response.Cookies("RalteLix").Expires = CDate("1/1/1980")
+                        Context.Response.Cookies("JE_CartID").Expires = CDate("1/1/1980")
                     Catch ex As Exception
 
                     End Try
