@@ -26,7 +26,7 @@ Public Class CartTests
             {"ItemIDText", itemID}, {"QuantityText", CStr(quantity)}, {"UnitOption", CStr(unitOption)}})
     End Function
 
-    Private Shared Function Line(cartID As Integer, itemID As String) As DataRow
+    Friend Shared Function Line(cartID As Integer, itemID As String) As DataRow
         Return Lines(cartID).Rows.Cast(Of DataRow).FirstOrDefault(Function(r) CStr(r("ItemID")).Trim = itemID)
     End Function
 

@@ -115,7 +115,7 @@ Public Class CheckoutTests
         CartTests.AddItem(site, "PS-4030", 1)
         Assert.Contains("Product+Was+Added+To+Your+Cart.", site.Url)
         Assert.NotEqual(cartID, site.CartID())
-        Assert.Contains(Lines(site.CartID()).Rows.Cast(Of DataRow), Function(r) CStr(r("ItemID")).Trim = "PS-4030")
+        Assert.NotNull(CartTests.Line(site.CartID(), "PS-4030"))
     End Sub
 
     ' The dealer's locked form, a drop-ship address, the UPS ground quote and
